@@ -1,0 +1,56 @@
+Partial Class MDIMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuMasters As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTransactions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReports As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUtility As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsInBox As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusBar As System.Windows.Forms.StatusStrip
+    Friend WithEvents tsFav As System.Windows.Forms.ToolStrip
+    Friend WithEvents mnuTab As System.Windows.Forms.TabPage
+    Friend WithEvents lvFavourites As System.Windows.Forms.ListView
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
+    Friend WithEvents mnuActions As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuCloseAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLogOut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuChangeFinancial As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuChangePwd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TVW As System.Windows.Forms.TreeView
+    Friend WithEvents cmdHome As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmdAddToFav As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdRemoveFav As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnTransactions As System.Windows.Forms.Button
+    Friend WithEvents btnReports As System.Windows.Forms.Button
+    Friend WithEvents btnUtilities As System.Windows.Forms.Button
+    Friend WithEvents btnInBox As System.Windows.Forms.Button
+    Friend WithEvents btnFavorites As System.Windows.Forms.Button
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents cmdHelp As System.Windows.Forms.ToolStripButton
+    Public WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Public WithEvents tlpDBGen As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents GenDB2 As RightCLS.GenDB
+    Public WithEvents GenDB3 As RightCLS.GenDB
+    Public WithEvents GenDB4 As RightCLS.GenDB
+    Public WithEvents GenDB1 As RightCLS.GenDB
+    Friend WithEvents RegisterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuListing As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RemoveFromFavoriteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsTasks As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnMasters As System.Windows.Forms.Button
+    Friend WithEvents btnTasks As System.Windows.Forms.Button
+    Friend WithEvents btnDocuments As System.Windows.Forms.Button
+    Friend WithEvents btnMasterListing As System.Windows.Forms.Button
+    Friend WithEvents cmdBIDisplay As System.Windows.Forms.ToolStripDropDownButton
+End Class
