@@ -278,7 +278,7 @@ Partial Public Class MDIMain
             End If
             If blnLogOut = False Then
                 SqlConn.Close()
-                Application.Exit()
+                If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
                 GC.Collect()
             End If
 

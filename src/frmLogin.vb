@@ -6,7 +6,9 @@ Public Class frmLogin
     Private Sub frmLogin_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             SqlConn.Close()
-            Application.Exit()
+            ' Application.Exit closes this window again (ApplicationExitCall); Mono doesn't stop
+            ' that re-entry, so only a first close calls it.
+            If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
             GC.Collect()
         Catch ex As Exception
         End Try
@@ -53,8 +55,8 @@ Public Class frmLogin
             Regcom = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\RITS\CompanyKey", "ERPCompany", Nothing)
 
             If RegAuth IsNot Nothing Then cmb_Auth.SelectedItem = RegAuth
-            If RegFY IsNot Nothing Then cmbFinYear.SelectedItem = RegFY
             If Regcom IsNot Nothing Then cmbCompany.SelectedItem = Regcom
+            If RegFY IsNot Nothing Then cmbFinYear.SelectedItem = RegFY
             If RegUser Is Nothing Then
                 txtUserId.Text = ""
                 txtUserId.SelectAll()
@@ -111,6 +113,8 @@ Public Class frmLogin
             'Store to Registry
             If g_User = "" Then Exit Sub
             If cmbCompany.Items.Count > 0 Then ValidateCompany()
+            ' A refused licence check closes this window (Application.Exit): the sign-in ends there.
+            If Me.IsDisposed Then Exit Sub
 
             My.Computer.Registry.CurrentUser.CreateSubKey("RITS\UserNameKey")
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\RITS\UserNameKey", "username", txtUserId.Text)

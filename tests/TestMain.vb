@@ -9,8 +9,12 @@ Imports NUnit.Framework.Internal
 ''' regular expression on their full names. The exit code is the number of failures.
 ''' </summary>
 Public Module TestMain
+    ' NUnit captures Console.Out while tests run: reports go to the process's own output.
+    Private ReadOnly Out As IO.TextWriter = Console.Out
+
     <STAThread>
     Public Function Main(ByVal args() As String) As Integer
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
         Dim runner As New NUnitTestAssemblyRunner(New DefaultTestAssemblyBuilder())
         runner.Load(GetType(TestMain).Assembly, New Dictionary(Of String, Object) From {{"NumberOfTestWorkers", 0}})
         Dim filter As TestFilter = TestFilter.Empty
@@ -25,12 +29,12 @@ Public Module TestMain
         Public Sub TestStarted(ByVal test As ITest) Implements ITestListener.TestStarted
         End Sub
         Public Sub TestFinished(ByVal result As ITestResult) Implements ITestListener.TestFinished
-            If result.Test.IsSuite Then Exit Sub
-            Console.WriteLine("{0} {1}", result.ResultState.Status.ToString.ToUpper, result.Test.FullName)
-            If result.ResultState.Status = TestStatus.Failed Then Console.WriteLine(result.Message & vbLf & result.StackTrace)
+            If result.Test.IsSuite AndAlso result.ResultState.Site <> FailureSite.SetUp Then Exit Sub
+            Out.WriteLine("{0} {1}", result.ResultState.Status.ToString.ToUpper, result.Test.FullName)
+            If result.ResultState.Status = TestStatus.Failed Then Out.WriteLine(result.Message & vbLf & result.StackTrace)
         End Sub
         Public Sub TestOutput(ByVal output As TestOutput) Implements ITestListener.TestOutput
-            Console.Write(output.Text)
+            Out.Write(output.Text)
         End Sub
         Public Sub SendMessage(ByVal message As TestMessage) Implements ITestListener.SendMessage
         End Sub
