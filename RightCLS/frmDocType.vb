@@ -3,9 +3,9 @@ Public Class frmDocType
     Inherits Form
 
     Public TTGroup As String
-    Private WithEvents lstType As New ListBox
-    Private WithEvents cmdOK As New Button
-    Private cmdCancel As New Button
+    Friend WithEvents lstType As New ListBox
+    Friend WithEvents cmdOK As New Button
+    Friend cmdCancel As New Button
 
     Public Sub New()
         Me.StartPosition = FormStartPosition.CenterParent

@@ -68,7 +68,7 @@ Partial Public Class MDIMain
                 Return False
             End If
             Dim oNewTab As TabPage = New TabPage()
-            frm.MdiParent = Me
+            ' No MdiParent: Mono refuses a form with an MDI parent inside a tab page.
             frm.TopLevel = False
             ' Stores the TTType as passed, before the lookup below replaces it.
             frm.Tag = FormMode & ";" & TTType & ";" & MenuID
@@ -109,7 +109,7 @@ Partial Public Class MDIMain
                 TabControl1.TabPages.Insert(newTabIndex, oNewTab)
             End If
 
-            TabControl1.TabPages(newTabIndex).BringToFront()
+            ' No BringToFront on the page: under Mono it moves the page to the first tab.
             TabControl1.SelectedTab = oNewTab
             TabControl1.SelectedTab = TabControl1.TabPages(newTabIndex)
             TabControl1.TabPages(newTabIndex).AutoScroll = True
@@ -146,7 +146,7 @@ Partial Public Class MDIMain
                 Return False
             End If
             Dim oNewTab As TabPage = New TabPage()
-            frm.MdiParent = Me
+            ' No MdiParent: Mono refuses a form with an MDI parent inside a tab page.
             frm.TopLevel = False
             ' Empty fields keep the "FormMode;TTType;MenuID" shape used by AddTab.
             frm.Tag = ";;"
@@ -180,7 +180,7 @@ Partial Public Class MDIMain
                 TabControl1.TabPages.Insert(newTabIndex, oNewTab)
             End If
 
-            TabControl1.TabPages(newTabIndex).BringToFront()
+            ' No BringToFront on the page: under Mono it moves the page to the first tab.
             TabControl1.SelectedTab = oNewTab
             TabControl1.SelectedTab = TabControl1.TabPages(newTabIndex)
             TabControl1.TabPages(newTabIndex).AutoScroll = True
@@ -214,7 +214,7 @@ Partial Public Class MDIMain
                 Return False
             End If
             Dim oNewTab As TabPage = New TabPage()
-            frm.MdiParent = Me
+            ' No MdiParent: Mono refuses a form with an MDI parent inside a tab page.
             frm.TopLevel = False
             frm.Tag = ";;"
             oNewTab.Tag = ";"
@@ -247,7 +247,7 @@ Partial Public Class MDIMain
                 TabControl1.TabPages.Insert(newTabIndex, oNewTab)
             End If
 
-            TabControl1.TabPages(newTabIndex).BringToFront()
+            ' No BringToFront on the page: under Mono it moves the page to the first tab.
             TabControl1.SelectedTab = oNewTab
             TabControl1.SelectedTab = TabControl1.TabPages(newTabIndex)
             TabControl1.TabPages(newTabIndex).AutoScroll = True

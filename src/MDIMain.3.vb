@@ -209,7 +209,7 @@ Partial Public Class MDIMain
 
             frm.Text = MenuName
 
-            frm.MdiParent = Me
+            ' No MdiParent: Mono refuses a form with an MDI parent inside a tab page.
             ' TopLevel must be False for the form to be hosted as a borderless maximised child.
             frm.TopLevel = False
             frm.FormBorderStyle = Windows.Forms.FormBorderStyle.None

@@ -105,7 +105,7 @@ Partial Public Class MDIMain
 
                 'ELSE OPEN IN TAB
                 frm.Text = DocType
-                frm.MdiParent = Me
+                ' No MdiParent: Mono refuses a form with an MDI parent inside a tab page.
                 ' A form must stop being top-level before it can be hosted as a child control
                 ' inside a tab page.
                 frm.TopLevel = False

@@ -29,7 +29,7 @@ Partial Public Class MDIMain
             End If
 
             Dim tb As New TabPage
-            frm.MdiParent = Me
+            ' No MdiParent: Mono refuses a form with an MDI parent inside a tab page.
             frm.TopLevel = False
             frm.Tag = FormMode + ";" + TTType + ";" + MenuID
             tb.Tag = MenuID + ";" + TTType
@@ -73,7 +73,7 @@ Partial Public Class MDIMain
                 Me.TabControl1.TabPages.Insert(indx, tb)
             End If
 
-            Me.TabControl1.TabPages(indx).BringToFront()
+            ' No BringToFront on the page: under Mono it moves the page to the first tab.
             Me.TabControl1.SelectedTab = tb
             Me.TabControl1.SelectedTab = Me.TabControl1.TabPages(indx)
             Me.TabControl1.TabPages(indx).AutoScroll = True

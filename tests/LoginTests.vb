@@ -14,9 +14,7 @@ Public Class LoginTests
     <TearDown>
     Public Sub CloseLogin()
         If f IsNot Nothing Then f.Dispose()
-        For Each m As Form In Application.OpenForms.Cast(Of Form).ToList
-            m.Dispose()
-        Next
+        Session.CloseAll()
     End Sub
 
     Private Sub OpenLogin()
@@ -148,8 +146,8 @@ Public Class LoginTests
     <Test>
     Public Sub L6_LinksEnterAndCancel()
         OpenLogin()
-        Assert.IsTrue(Ui.Launches("mailto:info@vendor.example", Sub() Ui.ClickLink(f.lblemail)))
-        Assert.IsTrue(Ui.Launches("http://www.vendor.example", Sub() Ui.ClickLink(f.lblweb)))
+        Assert.IsTrue(Ui.Launches("mailto:info@vendor.example", Sub() Ui.Fire(f.lblemail, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lblemail.Links(0)))))
+        Assert.IsTrue(Ui.Launches("http://www.vendor.example", Sub() Ui.Fire(f.lblweb, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lblweb.Links(0)))))
         f.cmb_Auth.SelectedItem = "ObbeTor Authentication"
         f.txtUserId.Text = "ADMIN"
         f.txtUserId.Focus()

@@ -20,6 +20,9 @@ Public Module TestMain
         Dim filter As TestFilter = TestFilter.Empty
         If args.Length > 0 Then filter = TestFilter.FromXml("<filter><test re=""1"">" & Security.SecurityElement.Escape(args(0)) & "</test></filter>")
         Dim result As ITestResult = runner.Run(New Listener, filter)
+        ' Finalizers that talk to the X server run now, while it is still connected.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Console.WriteLine("{0} passed, {1} failed", result.PassCount, result.FailCount)
         Return result.FailCount
     End Function

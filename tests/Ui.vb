@@ -81,8 +81,14 @@ Public Module Ui
         End Try
     End Function
 
-    ''' <summary>A click on the link label's link.</summary>
-    Public Sub ClickLink(ByVal link As LinkLabel)
-        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+    ''' <summary>Raises an event as a control does on the user's input: its protected On... method.</summary>
+    Public Sub Fire(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
+        target.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>A click on a tree node, with the left button unless another is given.</summary>
+    Public Sub ClickNode(ByVal node As TreeNode, Optional ByVal button As MouseButtons = MouseButtons.Left)
+        Dim b As Drawing.Rectangle = node.Bounds
+        Fire(node.TreeView, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(node, button, 1, b.X + 2, b.Y + b.Height \ 2))
     End Sub
 End Module
