@@ -324,12 +324,14 @@ Partial Public Class MDIMain
 
     End Function
 
-    Private Sub MDIMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    ' The search box's own KeyDown too: under Mono its keys don't reach the form's KeyPreview.
+    Private Sub MDIMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown, txtSearchMenu.KeyDown
         If e.KeyCode = Keys.F1 Then
             e.Handled = True
             Me.cmdHelp.PerformClick()
         ElseIf e.KeyCode = Keys.F5 Then
             If Me.txtSearchMenu.Focused Then
+                e.Handled = True
                 ' Works on a copy, so dtSMenu keeps its MenuTag column.
                 Dim tmpDT As DataTable = dtSMenu.Copy
                 tmpDT.Columns.Remove("MenuTag")

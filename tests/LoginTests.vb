@@ -151,10 +151,10 @@ Public Class LoginTests
         f.cmb_Auth.SelectedItem = "ObbeTor Authentication"
         f.txtUserId.Text = "ADMIN"
         f.txtUserId.Focus()
-        Ui.Run(Sub() SendKeys.Send("{ENTER}"))
+        Ui.Run(Sub() Ui.Key("Return"))
         Assert.IsTrue(f.txtPwd.Focused, "Enter moves on to the password")
         f.txtPwd.Text = "wrong"
-        CollectionAssert.AreEqual({"Invalid password"}, Ui.Run(Sub() SendKeys.Send("{ENTER}")))
+        CollectionAssert.AreEqual({"Invalid password"}, Ui.Run(Sub() Ui.Key("Return")))
         Ui.Run(Sub() f.cmdCancel.PerformClick())
         Assert.IsTrue(f.IsDisposed)
     End Sub

@@ -137,6 +137,108 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
+    Public Sub M3_TheSidePanelBuildsEachTreeAndOpensALeaf()
+        m = OpenMain()
+        Ui.Run(Sub() m.cmdHome.PerformClick())
+        Assert.IsFalse(m.SplitContainer1.Panel1Collapsed)
+        Assert.AreEqual("Favorites", m.TVW.Nodes(0).Text)
+        CollectionAssert.AreEqual({"Customers", "Change Password"}, Captions(m.TVW.Nodes(0).Nodes))
+        Dim trees As New Dictionary(Of Button, String()) From {
+            {m.btnMasters, {"Masters", "Customers", "Suppliers", "Inventory"}},
+            {m.btnMasterListing, {"Listing", "Customers", "Suppliers", "Inventory"}},
+            {m.btnTransactions, {"Transactions", "Purchasing", "Sales Invoices", "Leave Requests", "Document Browser"}},
+            {m.btnReports, {"Reports", "BI Tables", "Sales Analysis"}},
+            {m.btnUtilities, {"Utilities", "Change Password", "Change Financial Year", "Document Search"}}}
+        For Each tree In trees
+            Ui.Run(Sub() tree.Key.PerformClick())
+            CollectionAssert.AreEqual(tree.Value, {m.TVW.Nodes(0).Text}.Concat(Captions(m.TVW.Nodes(0).Nodes)), tree.Value(0))
+        Next
+        Ui.Run(Sub() m.btnMasters.PerformClick())
+        Ui.Run(Sub() Ui.ClickNode(m.TVW.Nodes(0).Nodes("M30")))
+        CollectionAssert.IsEmpty(Tabs(m), "a branch opens nothing")
+        Ui.Run(Sub() Ui.ClickNode(m.TVW.Nodes(0).Nodes("M20")))
+        CollectionAssert.AreEqual({"Suppliers"}, Tabs(m))
+        Ui.Run(Sub() m.cmdHome.PerformClick())
+        Assert.IsTrue(m.SplitContainer1.Panel1Collapsed)
+    End Sub
+
+    <Test>
+    Public Sub M4_FavouritesFromTheTreeAndTheBar()
+        m = OpenMain()
+        Ui.Run(Sub() m.cmdHome.PerformClick())
+        Ui.Run(Sub() m.btnMasters.PerformClick())
+        Ui.Run(Sub() Ui.ClickNode(m.TVW.Nodes(0).Nodes("M20"), MouseButtons.Right))
+        Ui.Run(Sub() m.cmdAddToFav.PerformClick())
+        CollectionAssert.Contains(Captions(m.tsFav.Items), " Suppliers ")
+        Assert.AreEqual(1, CInt(RDB_ReturnVal("select count(*) from rtMenuFavorite where MENU_CD='M20' and MENU_USER='ADMIN'")))
+        Ui.Run(Sub() m.cmdRemoveFav.PerformClick())
+        CollectionAssert.DoesNotContain(Captions(m.tsFav.Items), " Suppliers ")
+        Assert.AreEqual(0, CInt(RDB_ReturnVal("select count(*) from rtMenuFavorite where MENU_CD='M20'")))
+
+        Ui.Fire(m.tsFav.Items("M10"), "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0))
+        Ui.Run(Sub() m.RemoveFromFavoriteToolStripMenuItem.PerformClick())
+        CollectionAssert.DoesNotContain(Captions(m.tsFav.Items), " Customers ")
+        RDB_ExecuteNonQuery("insert into rtMenuFavorite values ('M10', 'ADMIN')")
+
+        Ui.Run(Sub() m.tsFav.Items("U10").PerformClick())
+        Assert.AreEqual(1, Application.OpenForms.OfType(Of RightUTL.frmChangePassword).Count, "a bar button opens its form")
+    End Sub
+
+    <Test>
+    Public Sub M5_SearchOpensTheTypedOrTheLookedUpMenu()
+        m = OpenMain()
+        m.txtSearchMenu.Text = "Nothing Like It"
+        m.txtSearchMenu.Focus()
+        Ui.Run(Sub() Ui.Key("Return"))
+        CollectionAssert.IsEmpty(Tabs(m))
+        m.txtSearchMenu.Text = "Sales Invoices(Transactions)"
+        Ui.Run(Sub() Ui.Key("Return"))
+        CollectionAssert.AreEqual({"Sales Invoices(Transactions)(SINV)"}, Tabs(m))
+        m.txtSearchMenu.Focus()
+        Ui.Run(Sub() Ui.Key("F5"), Sub(d)
+                                                 CType(d, frmHelp).txtFilter.Text = "Suppliers"
+                                                 Ui.Key("Return")
+                                             End Sub)
+        Assert.AreEqual("M20", wsgFind)
+        CollectionAssert.AreEqual({"Sales Invoices(Transactions)(SINV)", "Suppliers"}, Tabs(m))
+    End Sub
+
+    <Test>
+    Public Sub M12_TheBIDropdownOpensItsForms()
+        m = OpenMain()
+        Ui.Run(Sub() Item(m.cmdBIDisplay, "Sales Analysis").PerformClick())
+        Ui.Run(Sub() Item(m.cmdBIDisplay, "BI Tables").PerformClick())
+        CollectionAssert.AreEqual({"Sales Analysis(SINV)", "BI Tables"}, Tabs(m))
+        Assert.AreEqual("RTBITool.frmBITablesMaster", m.TabControl1.SelectedTab.Controls(0).GetType.FullName)
+    End Sub
+
+    <Test>
+    Public Sub M15_ModuleFormsUseTheMainWindow()
+        m = OpenMain()
+        Dim a As Form = New Form With {.Name = "frmA"}
+        Assert.IsTrue(m.AddForm(a, "Form A"))
+        Dim again As Form = New Form With {.Name = "frmA"}
+        Assert.IsTrue(m.AddForm(again, "Form A"))
+        Assert.AreSame(a, again, "AddForm hands back the form already open")
+        Assert.IsTrue(m.AddTab(New Form With {.Name = "frmB"}, "Form B"))
+        Assert.IsFalse(m.AddTab(New Form With {.Name = "frmB"}, "Form B"))
+        CollectionAssert.AreEqual({"Form A", "Form B"}, Tabs(m))
+        wsgFinYear = "2025"
+        m.AddStatusLabels()
+        CollectionAssert.Contains(Captions(m.StatusBar.Items), "|  Financial Year : 2025")
+        Ui.Run(Sub() m.cmdHome.PerformClick())
+        Ui.Run(Sub() m.btnInBox.PerformClick())
+        Dim before As Integer = m.TVW.Nodes("Alerts").GetNodeCount(True)
+        RDB_ExecuteNonQuery("update DMSNOTIFYH set TH_FLAG='Y' where TH_DOC_NO='GRN-2001'")
+        Try
+            Ui.Run(Sub() m.RefreshInBoxAll())
+            Assert.AreEqual(before - 2, m.TVW.Nodes("Alerts").GetNodeCount(True), "the Received subject and its type leave the Alerts")
+        Finally
+            RDB_ExecuteNonQuery("update DMSNOTIFYH set TH_FLAG=null where TH_DOC_NO='GRN-2001'")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub M2_AFormThatCannotBeFoundGivesAMessage()
         Dim frm As Form = Nothing
         Dim msgs As List(Of String) = Ui.Run(Sub() frm = GetDLLForm("frmMissing", "RightUTL"))

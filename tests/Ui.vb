@@ -81,6 +81,11 @@ Public Module Ui
         End Try
     End Function
 
+    ''' <summary>Presses a key (an X key name) on the active window, as the keyboard does.</summary>
+    Public Sub Key(ByVal name As String)
+        Process.Start("xdotool", "key " & name).WaitForExit()
+    End Sub
+
     ''' <summary>Raises an event as a control does on the user's input: its protected On... method.</summary>
     Public Sub Fire(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
         target.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(target, {e})
