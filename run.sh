@@ -17,6 +17,8 @@ services() {
     if ! psql -d postgres -c 'select 1' >/dev/null 2>&1; then
         runuser -u postgres -- psql -qc "create role obbetor login superuser password 'obbetor'"
     fi
+    # Reloaded databases get new type ids: a stand-in that knew the old ones starts afresh.
+    if [ "${1:-}" = --reset ]; then pkill -f 'SqlServer/bin/Release/net10.0/SqlServer.dll' || true; sleep 1; fi
     db/load.sh "$@"
     if ! (exec 3<>/dev/tcp/127.0.0.1/$OBBETOR_TDS_PORT) 2>/dev/null; then
         dotnet build stubs/SqlServer -c Release -v q -nologo

@@ -121,7 +121,8 @@ Public Module MdlGeneral
         Using f As New frmHelp
             f.Text = Caption
             f.dgvHelp.DataSource = dt.DefaultView
-            ArrengeDgv(f.dgvHelp, Titles.Split(","c), Array.ConvertAll(Widths.Split(","c), Function(w) NZ(w)), Aligns.Split(","c), Nothing)
+            ' Once shown: the grid makes its columns anew when it becomes visible.
+            AddHandler f.Shown, Sub() ArrengeDgv(f.dgvHelp, Titles.Split(","c), Array.ConvertAll(Widths.Split(","c), Function(w) NZ(w)), Aligns.Split(","c), Nothing)
             If f.ShowDialog(Owner) = DialogResult.OK AndAlso f.dgvHelp.CurrentRow IsNot Nothing Then
                 wsgFind = NS(f.dgvHelp.CurrentRow.Cells(0).Value)
                 wsgFindDesc = NS(f.dgvHelp.CurrentRow.Cells(1).Value)

@@ -32,7 +32,7 @@ insert into rtMenuMaster (MENU_CD, MENU_Name, MENU_ParentMenu, MENU_ERPProject, 
     ('U90', 'Old Utility', 'UTL', 'RightUTL', 'frmDocumentSearch', '', '', '', '', '', 1);
 insert into rtMenuUser values ('M10', 'JOHN'), ('M31', 'JOHN'), ('T20', 'JOHN'), ('R20', 'JOHN'), ('U10', 'JOHN'), ('U20', 'JOHN');
 insert into rtMenuFavorite values ('M10', 'ADMIN'), ('U10', 'ADMIN'), ('T20', 'JOHN');
-insert into rtMenuHelp values ('M10', '', 'Customers: the list of customers with their city.'),
+insert into rtMenuHelp values ('999', 'CUST', 'Customers: the list of customers with their city.'),
     ('T11', '', 'Purchase Documents: the purchase orders and goods receipts on file.'),
     ('T11', 'PO', 'Purchase Orders: the purchase orders on file, one row per document.');
 

@@ -276,6 +276,9 @@ Partial Public Class MDIMain
                 e.Cancel = True
                 Exit Sub
             End If
+            ' Hidden before the window goes: under Mono a tray icon still shown when it is disposed
+            ' fails, and its finalizer brings the program down when it ends.
+            NotifyIcon1.Visible = False
             If blnLogOut = False Then
                 SqlConn.Close()
                 If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
@@ -294,8 +297,9 @@ Partial Public Class MDIMain
     Private Function MDIClosing() As Boolean
         Try
 
-            For Each pageCollection As TabPage In TabControl1.TabPages
-                For Each ctrl As Control In pageCollection.Controls
+            ' Over copies: Mono's collections refuse a change while they are enumerated.
+            For Each pageCollection As TabPage In TabControl1.TabPages.Cast(Of TabPage).ToArray
+                For Each ctrl As Control In pageCollection.Controls.Cast(Of Control).ToArray
                     ' The page is selected before its form closes because MdiChild_Closed removes
                     ' the selected tab, not the closed form's own tab.
                     TabControl1.SelectedTab = pageCollection

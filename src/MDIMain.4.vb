@@ -306,8 +306,9 @@ Partial Public Class MDIMain
 
     Private Sub mnuCloseAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCloseAll.Click
         Try
-            For Each t As TabPage In TabControl1.TabPages
-                For Each c As Control In t.Controls
+            ' Over copies: Mono's collections refuse a change while they are enumerated.
+            For Each t As TabPage In TabControl1.TabPages.Cast(Of TabPage).ToArray
+                For Each c As Control In t.Controls.Cast(Of Control).ToArray
                     ' Each tab is selected before its form closes, so the form closes while
                     ' visible.
                     TabControl1.SelectedTab = t

@@ -343,8 +343,9 @@ Partial Public Class MDIMain
                 DGV.Top = Y
             End If
 
-            ArrengeDgv(DGV, arTitle.Split(","), wsWidth(arWidth), arAlign.Split(","), Nothing)
+            ' Shown first: under Mono the grid makes its columns anew when it becomes visible.
             DGV.Show()
+            ArrengeDgv(DGV, arTitle.Split(","), wsWidth(arWidth), arAlign.Split(","), Nothing)
 
             AddHandler TXT.Leave, AddressOf txtDGCD_Leave
             AddHandler TXT.KeyDown, AddressOf txtDGCD_KeyDown

@@ -22,9 +22,10 @@ Public Module Session
         Return m
     End Function
 
-    ''' <summary>Disposes the open windows, main windows first: they take their tray balloons with them.</summary>
+    ''' <summary>Disposes the open windows, main windows first with their tray icons hidden, as closing them does.</summary>
     Public Sub CloseAll()
         For Each f As Form In Application.OpenForms.Cast(Of Form).OrderBy(Function(w) If(TypeOf w Is MDIMain, 0, 1)).ToList
+            If TypeOf f Is MDIMain Then CType(f, MDIMain).NotifyIcon1.Visible = False
             If Not f.IsDisposed Then f.Dispose()
         Next
     End Sub
