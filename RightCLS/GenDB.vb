@@ -5,30 +5,29 @@
 Public Class GenDB
     Inherits UserControl
 
-    Public WithEvents cmbGDBList As New ComboBox
-    Public WithEvents cmbType As New ComboBox
-    Public WithEvents cmdMaxRestore As New Button
+    ' A tool strip: its items click even while the dashboards are hidden, as MDIMain's load does.
+    Public WithEvents cmbGDBList As New ToolStripComboBox
+    Public WithEvents cmbType As New ToolStripComboBox
+    Public WithEvents cmdMaxRestore As New ToolStripButton
     Private dgvGDB As New CustomDGV
     Private blnMax As Boolean
 
     Public Sub New()
-        Dim pnlTop As New FlowLayoutPanel
-        pnlTop.Dock = DockStyle.Top
-        pnlTop.Height = 28
+        Dim tsTop As New ToolStrip
+        tsTop.GripStyle = ToolStripGripStyle.Hidden
         cmbGDBList.DropDownStyle = ComboBoxStyle.DropDownList
         cmbGDBList.Width = 200
         cmbType.DropDownStyle = ComboBoxStyle.DropDownList
         cmbType.Width = 80
         cmdMaxRestore.Text = "Maximise"
-        cmdMaxRestore.AutoSize = True
-        pnlTop.Controls.AddRange(New Control() {cmbGDBList, cmbType, cmdMaxRestore})
+        tsTop.Items.AddRange(New ToolStripItem() {cmbGDBList, cmbType, cmdMaxRestore})
         dgvGDB.Dock = DockStyle.Fill
         dgvGDB.ReadOnly = True
         dgvGDB.AllowUserToAddRows = False
         dgvGDB.RowHeadersVisible = False
         dgvGDB.BackgroundColor = Color.AliceBlue
         Me.Controls.Add(dgvGDB)
-        Me.Controls.Add(pnlTop)
+        Me.Controls.Add(tsTop)
     End Sub
 
     Public Sub InitGDB()

@@ -5,6 +5,7 @@ Public Class frmDocHelp
     Private txtHelp As New TextBox
 
     Public Sub New()
+        Me.Name = "frmDocHelp"
         Me.StartPosition = FormStartPosition.CenterParent
         Me.Size = New Size(600, 400)
         Me.BackColor = g_color

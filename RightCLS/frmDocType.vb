@@ -8,6 +8,7 @@ Public Class frmDocType
     Friend cmdCancel As New Button
 
     Public Sub New()
+        Me.Name = "frmDocType"
         Me.StartPosition = FormStartPosition.CenterParent
         Me.Size = New Size(360, 300)
         Me.Text = "Document Type"

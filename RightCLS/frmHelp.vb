@@ -6,6 +6,7 @@ Public Class frmHelp
     Friend WithEvents dgvHelp As New CustomDGV
 
     Public Sub New()
+        Me.Name = "frmHelp"
         Me.StartPosition = FormStartPosition.CenterParent
         Me.Size = New Size(600, 400)
         Me.KeyPreview = True

@@ -6,6 +6,7 @@ Public Class frmChangeFinanctialYear
     Friend WithEvents cmdOK As New Button
 
     Public Sub New()
+        Me.Name = "frmChangeFinanctialYear"
         Me.Text = "Change Financial Year"
         Me.Size = New Size(380, 120)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog

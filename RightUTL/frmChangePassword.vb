@@ -9,6 +9,7 @@ Public Class frmChangePassword
     Friend WithEvents cmdCancel As New Button
 
     Public Sub New()
+        Me.Name = "frmChangePassword"
         Me.Text = "Change Password"
         Me.Size = New Size(340, 190)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog

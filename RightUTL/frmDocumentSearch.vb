@@ -5,6 +5,7 @@ Public Class frmDocumentSearch
     Friend dgvDocs As New CustomDGV
 
     Public Sub New()
+        Me.Name = "frmDocumentSearch"
         dgvDocs.Dock = DockStyle.Fill
         dgvDocs.ReadOnly = True
         dgvDocs.AllowUserToAddRows = False

@@ -8,6 +8,7 @@ Public Class frmNotificationEntry
     Private Subject As String
 
     Public Sub New()
+        Me.Name = "frmNotificationEntry"
         dgvNotify.Dock = DockStyle.Fill
         dgvNotify.ReadOnly = True
         dgvNotify.AllowUserToAddRows = False

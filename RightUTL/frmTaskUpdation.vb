@@ -20,6 +20,7 @@ Public Class frmTaskUpdation
     Private TaskID As String = ""
 
     Public Sub New()
+        Me.Name = "frmTaskUpdation"
         lblTask.Dock = DockStyle.Top
         lblTask.Height = 110
         dgvTasks.Dock = DockStyle.Fill

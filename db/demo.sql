@@ -68,7 +68,7 @@ insert into JBTASKD (TD_USER, TD_DOC_TYPE, TD_TYPE, TD_DOC_NO, TD_DATE, TD_PARTI
     ('JOHN', 'SINV', 'Review', 'SINV-4990', current_date - 40, 'Oasis Retail', 'Agree payment plan', current_date + 3, 0);
 
 insert into rtdbmast values
-    ('DB01', 'Pending Approvals', 'select SUB_DOC_TYPE as DocType, SUB_DOC_NO as DocNo, SUB_FROM_USER as FromUser, SUB_DATE as Submitted from DMSSUBMIT where SUB_STATUS=''P''', 'Grid', 0),
+    ('DB01', 'Pending Approvals', 'select SUB_DOC_TYPE as DocType, SUB_DOC_NO as DocNo, SUB_FROM_USER as FromUser, SUB_DATE as Submitted from DMSSUBMIT where SUB_STATUS=''P''', 'Grid', 1),
     ('DB02', 'Open Tasks', 'select TD_USER as UserID, TD_DOC_NO as DocNo, TD_TASK as Task, TD_DUEDT as Due from JBTASKD where TD_DONE=0 order by TD_DUEDT', 'Grid', 0),
     ('DB03', 'Documents on File', 'select ATT_CLASS as Class, DOC_TYPE as DocType, count(*) as Documents from DMSDOCS group by ATT_CLASS, DOC_TYPE', 'Grid', 0),
     ('DB04', 'Unread Notifications', 'select TH_TO_USER as UserID, TH_SUBJECT as Subject, TH_DOC_NO as DocNo, TH_REMARKS as Remarks from DMSNOTIFYH where isnull(TH_FLAG,'''')=''''', 'Grid', 1),

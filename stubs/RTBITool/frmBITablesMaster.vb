@@ -4,6 +4,7 @@ Public Class frmBITablesMaster
     Inherits Form
 
     Public Sub New()
+        Me.Name = "frmBITablesMaster"
         Me.Text = "BI Tables"
         Me.Controls.Add(New Label With {.Text = "BI tool stand-in: the BI module is not installed here.", .AutoSize = True, .Location = New Point(12, 12)})
     End Sub
