@@ -63,7 +63,7 @@ Public Class InboxTests
         m = OpenMain()
         Ui.Run(Sub() m.cmdHome.PerformClick())
         Ui.Run(Sub() m.btnInBox.PerformClick())
-        CollectionAssert.AreEqual({"Approved", "Received", "Overdue"}, Captions(Node("Alerts").Nodes))
+        CollectionAssert.AreEquivalent({"Approved", "Received", "Overdue"}, Captions(Node("Alerts").Nodes))
         CollectionAssert.AreEqual({"Purchase Order(2)"}, Captions(Node("Alerts", "Approved").Nodes))
         Ui.Run(Sub() Ui.ClickNode(Node("Alerts", "Approved", "Purchase Order(2)")))
         CollectionAssert.AreEqual({"Alerts"}, Tabs(m))

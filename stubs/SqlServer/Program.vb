@@ -81,17 +81,7 @@ Friend Class PayloadReader
     Public Function ReadValue() As Object
         Dim type = U8()
         Select Case type
-            Case &H1F : Return Nothing                                  ' NULLTYPE
-            Case &H30 : Return U8()                                     ' INT1
-            Case &H32 : Return U8() <> 0                                ' BIT
-            Case &H34 : Return CInt(BitConverter.ToInt16(Bytes(2), 0))  ' INT2
-            Case &H38 : Return I32()                                    ' INT4
-            Case &H7F : Return BitConverter.ToInt64(Bytes(8), 0)        ' INT8
-            Case &H3B : Return CDbl(BitConverter.ToSingle(Bytes(4), 0)) ' FLT4
-            Case &H3E : Return BitConverter.ToDouble(Bytes(8), 0)       ' FLT8
-            Case &H3A, &H3D : Return ReadDateTime(If(type = &H3A, 4, 8))
-            Case &H3C, &H7A : Return ReadMoney(If(type = &H7A, 4, 8))
-            Case &H26, &H68, &H6D, &H6E, &H6F, &H24                     ' INTN BITN FLTN MONEYN DATETIMN GUID
+            Case &H26, &H68, &H6D, &H6F                                 ' INTN BITN FLTN DATETIMN
                 U8()
                 Dim n = U8()
                 If n = 0 Then Return Nothing
@@ -105,11 +95,9 @@ Friend Class PayloadReader
                         End Select
                     Case &H68 : Return U8() <> 0
                     Case &H6D : Return If(n = 4, CDbl(BitConverter.ToSingle(Bytes(4), 0)), BitConverter.ToDouble(Bytes(8), 0))
-                    Case &H6E : Return ReadMoney(n)
-                    Case &H6F : Return ReadDateTime(n)
-                    Case Else : Return New Guid(Bytes(16))
+                    Case Else : Return New Date(1900, 1, 1).AddDays(I32()).AddMilliseconds(Math.Round(UInt(4) * 10 / 3.0))
                 End Select
-            Case &H6A, &H6C, &H37, &H3F                                 ' DECIMAL / NUMERIC
+            Case &H6A, &H6C                                             ' DECIMALN NUMERICN
                 U8() : U8()
                 Dim scale = U8(), n = U8()
                 If n = 0 Then Return Nothing
@@ -117,21 +105,9 @@ Friend Class PayloadReader
                 Dim mag(15) As Byte
                 Array.Copy(Bytes(n - 1), mag, n - 1)
                 Return New Decimal(BitConverter.ToInt32(mag, 0), BitConverter.ToInt32(mag, 4), BitConverter.ToInt32(mag, 8), negative, CByte(scale))
-            Case &H28                                                   ' DATEN
-                If U8() = 0 Then Return Nothing
-                Return New Date(1, 1, 1).AddDays(UInt(3))
-            Case &H29, &H2A, &H2B                                       ' TIMEN DATETIME2N DATETIMEOFFSETN
-                Dim scale = U8(), n = U8()
-                If n = 0 Then Return Nothing
-                Dim time = TimeSpan.FromTicks(UInt(If(type = &H29, n, If(type = &H2A, n - 3, n - 5))) * CLng(Math.Pow(10, 7 - scale)))
-                If type = &H29 Then Return time
-                Dim value = New Date(1, 1, 1).AddDays(UInt(3)).Add(time)
-                If type = &H2A Then Return value
-                U16()   ' offset: the value is UTC already
-                Return New DateTimeOffset(value, TimeSpan.Zero)
-            Case &HA5, &HAD, &HA7, &HAF, &HE7, &HEF                     ' (VAR)BINARY, (VAR)CHAR, N(VAR)CHAR
+            Case &HA5, &HE7, &HEF                                       ' BIGVARBINARY, NVARCHAR, NCHAR
                 Dim maxLen = U16()
-                If type <> &HA5 AndAlso type <> &HAD Then Bytes(5)      ' collation
+                If type <> &HA5 Then Bytes(5)                           ' collation
                 Dim data As Byte()
                 If maxLen = &HFFFF Then
                     data = Plp()
@@ -139,36 +115,10 @@ Friend Class PayloadReader
                     Dim n = U16()
                     data = If(n = &HFFFF, Nothing, Bytes(n))
                 End If
-                Return Decode(type, data)
-            Case &H22, &H23, &H63                                       ' IMAGE, TEXT, NTEXT
-                I32()
-                If type <> &H22 Then Bytes(5)
-                Dim n = I32()
-                Return Decode(type, If(n = -1, Nothing, Bytes(n)))
+                If data Is Nothing OrElse type = &HA5 Then Return data
+                Return Encoding.Unicode.GetString(data)
             Case Else
                 Throw New NotSupportedException("parameter type 0x" & type.ToString("X2"))
         End Select
-    End Function
-
-    Private Shared Function Decode(type As Integer, data As Byte()) As Object
-        If data Is Nothing Then Return Nothing
-        Select Case type
-            Case &HE7, &HEF, &H63 : Return Encoding.Unicode.GetString(data)
-            Case &HA7, &HAF, &H23 : Return Encoding.Latin1.GetString(data)
-            Case Else : Return data
-        End Select
-    End Function
-
-    ''' <summary>DATETIME (days since 1900-01-01, 1/300 s) or SMALLDATETIME (days, minutes).</summary>
-    Private Function ReadDateTime(n As Integer) As Date
-        If n = 4 Then Return New Date(1900, 1, 1).AddDays(U16()).AddMinutes(U16())
-        Dim days = I32()
-        Return New Date(1900, 1, 1).AddDays(days).AddMilliseconds(Math.Round(UInt(4) * 10 / 3.0))
-    End Function
-
-    Private Function ReadMoney(n As Integer) As Decimal
-        If n = 4 Then Return I32() / 10000D
-        Dim hi As Long = I32()
-        Return ((hi << 32) Or UInt(4)) / 10000D
     End Function
 End Class

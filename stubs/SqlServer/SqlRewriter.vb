@@ -9,11 +9,7 @@ Module SqlRewriter
     ' Words that start a statement: a batch starting with one of them is not a procedure call.
     Private ReadOnly Keywords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
         "select", "insert", "update", "delete", "with", "exec", "execute", "create", "drop", "alter",
-        "set", "declare", "begin", "commit", "rollback", "end", "if", "while", "truncate", "grant",
-        "revoke", "use", "print", "return", "values", "merge", "table", "show", "explain", "analyze",
-        "vacuum", "call", "do", "copy", "lock", "fetch", "open", "close", "deallocate", "go",
-        "checkpoint", "discard", "reset", "notify", "listen", "unlisten", "reindex", "cluster",
-        "refresh", "prepare", "savepoint", "release", "start", "abort", "comment", "move", "load"}
+        "set", "declare", "begin", "commit", "rollback", "truncate", "grant", "values", "use"}
 
     ' Words that end the column list of a SELECT.
     Private ReadOnly ListEnd As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {

@@ -18,7 +18,6 @@ Public Class TdsSession
     Private ReadOnly conns As New Dictionary(Of String, NpgsqlConnection)(StringComparer.Ordinal)
     Private packetSize As Integer = 4096
     Private loginDb As String
-    Private currentDb As String
 
     Public Sub New(client As TcpClient, pgBase As String)
         Me.client = client
@@ -32,7 +31,6 @@ Public Class TdsSession
             Do
                 Dim type As Byte, status As Byte
                 Dim msg = ReadMessage(type, status)
-                If (status And &H18) <> 0 Then currentDb = loginDb   ' RESETCONNECTION(SKIPTRAN)
                 Select Case type
                     Case &H12 : Send(PreloginReply())
                     Case &H10 : If Not Login(msg) Then Exit Do
@@ -105,7 +103,6 @@ Public Class TdsSession
         packetSize = If(size >= 512 AndAlso size <= 32767, size, 4096)
         loginDb = Encoding.Unicode.GetString(msg, BitConverter.ToUInt16(msg, 68), BitConverter.ToUInt16(msg, 70) * 2)
         If loginDb = "" Then loginDb = If(New NpgsqlConnectionStringBuilder(pgBase).Database, "postgres")
-        currentDb = loginDb
         Dim t As New Tokens()
         Try
             GetConnection(loginDb)
@@ -134,19 +131,7 @@ Public Class TdsSession
     Private Function RunBatch(msg As Byte()) As Byte()
         Dim r As New PayloadReader(msg)
         r.SkipAllHeaders()
-        Dim sql = r.Ucs((msg.Length - r.Pos) \ 2)
-        Dim use = Regex.Match(sql, "^\s*use\s+[\[""]?([^\]""\s;]+)[\]""]?\s*;?\s*$", RegexOptions.IgnoreCase)
-        If Not use.Success Then Return Execute(sql, Nothing, False)
-        Try
-            GetConnection(use.Groups(1).Value)
-        Catch ex As Exception
-            Return ErrorReply(ErrorText(ex), False)
-        End Try
-        Dim t As New Tokens()
-        t.EnvChange(1, Tokens.BVarChar(use.Groups(1).Value), Tokens.BVarChar(currentDb))
-        currentDb = use.Groups(1).Value
-        t.Done(&HFD, 0, 0, 0)
-        Return t.ToArray()
+        Return Execute(r.Ucs((msg.Length - r.Pos) \ 2), Nothing, False)
     End Function
 
     Private Function RunRpc(msg As Byte()) As Byte()
@@ -166,20 +151,12 @@ Public Class TdsSession
         Catch ex As Exception
             Return ErrorReply("Cannot read the RPC parameters: " & ex.Message, True)
         End Try
-        Dim ps As New List(Of NpgsqlParameter)
-        Dim sql As String
-        If proc.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) Then
-            If values.Count = 0 Then Return ErrorReply("sp_executesql needs a statement", True)
-            sql = If(TryCast(values(0), String), "")
-            For i = 2 To values.Count - 1 : ps.Add(NewParam(names(i), values(i))) : Next
-        ElseIf proc.StartsWith("#") Then
-            Return ErrorReply("Unsupported system procedure id " & proc.Substring(1), True)
-        Else
-            ' a stored procedure called by name runs as a set-returning function
-            For i = 0 To values.Count - 1 : ps.Add(NewParam("p" & i, values(i))) : Next
-            sql = "select * from " & proc.Replace("[", "").Replace("]", "") & "(" & String.Join(",", ps.Select(Function(p) "@" & p.ParameterName)) & ")"
+        If Not proc.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) OrElse values.Count = 0 Then
+            Return ErrorReply("Only sp_executesql with a statement is supported, not " & proc, True)
         End If
-        Return Execute(sql, ps, True)
+        Dim ps As New List(Of NpgsqlParameter)
+        For i = 2 To values.Count - 1 : ps.Add(NewParam(names(i), values(i))) : Next
+        Return Execute(CStr(values(0)), ps, True)
     End Function
 
     Private Shared Function NewParam(name As String, value As Object) As NpgsqlParameter
@@ -198,17 +175,9 @@ Public Class TdsSession
             Dim pgSql = SqlRewriter.Rewrite(sql, db)
             Dim results As List(Of ResultSet)
             Dim affected As Long = -1
-            Using cmd As New NpgsqlCommand(pgSql, GetConnection(If(db, currentDb)))
+            Using cmd As New NpgsqlCommand(pgSql, GetConnection(If(db, loginDb)))
                 If ps IsNot Nothing Then cmd.Parameters.AddRange(ps.ToArray())
-                Try
-                    results = ReadAll(cmd, affected)
-                Catch ex As PostgresException When ex.SqlState = "42P18"
-                    ' "could not determine data type of parameter" (e.g. @p IS NULL): send strings as text
-                    For Each p As NpgsqlParameter In cmd.Parameters
-                        If p.NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Unknown Then p.NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Text
-                    Next
-                    results = ReadAll(cmd, affected)
-                End Try
+                results = ReadAll(cmd, affected)
             End Using
             Dim t As New Tokens()
             For Each rs In results
@@ -261,20 +230,12 @@ Public Class TdsSession
         Return If(pg IsNot Nothing, pg.MessageText, ex.Message)
     End Function
 
-    ''' <summary>The cached PostgreSQL connection of a database; a name not found as given is looked
-    ''' up case-insensitively among the server's databases.</summary>
+    ''' <summary>The cached PostgreSQL connection of a database.</summary>
     Private Function GetConnection(db As String) As NpgsqlConnection
         Dim c As NpgsqlConnection = Nothing
         If conns.TryGetValue(db, c) AndAlso c.State = ConnectionState.Open Then Return c
         If c IsNot Nothing Then c.Dispose() : conns.Remove(db)
-        Dim name = db
-        If db <> loginDb Then
-            Using cmd As New NpgsqlCommand("select datname from pg_database where lower(datname) = lower(@n) order by datname = @n desc limit 1", GetConnection(loginDb))
-                cmd.Parameters.AddWithValue("n", db)
-                name = If(TryCast(cmd.ExecuteScalar(), String), db)
-            End Using
-        End If
-        Dim b As New NpgsqlConnectionStringBuilder(pgBase) With {.Database = name, .SearchPath = "dbo,public", .Pooling = False}
+        Dim b As New NpgsqlConnectionStringBuilder(pgBase) With {.Database = db, .SearchPath = "dbo,public", .Pooling = False}
         c = New NpgsqlConnection(b.ConnectionString)
         c.Open()
         conns(db) = c
@@ -380,7 +341,7 @@ Friend Class ResultSet
         If t Is GetType(Boolean) Then Return Kind.Bit
         If t Is GetType(Decimal) Then Return Kind.Dec
         If t Is GetType(Single) OrElse t Is GetType(Double) Then Return Kind.Flt
-        If t Is GetType(Date) OrElse t Is GetType(DateOnly) OrElse t Is GetType(DateTimeOffset) Then Return Kind.DateTime
+        If t Is GetType(Date) OrElse t Is GetType(DateOnly) Then Return Kind.DateTime
         If t Is GetType(Byte()) Then Return Kind.Binary
         Return Kind.Text
     End Function
@@ -420,9 +381,7 @@ Friend Class ResultSet
             Case Kind.Int4 : w.Write(CByte(4)) : w.Write(CInt(v))
             Case Kind.Int8 : w.Write(CByte(8)) : w.Write(CLng(v))
             Case Kind.Bit : w.Write(CByte(1)) : w.Write(CByte(If(CBool(v), 1, 0)))
-            Case Kind.Flt
-                w.Write(CByte(8))
-                w.Write(If(TypeOf v Is Single, Double.Parse(CSng(v).ToString("R", CultureInfo.InvariantCulture), CultureInfo.InvariantCulture), CDbl(v)))
+            Case Kind.Flt : w.Write(CByte(8)) : w.Write(CDbl(v))
             Case Kind.Dec
                 Dim d = CDec(v)
                 Dim digits = Math.Abs(d).ToString("F" & scale, CultureInfo.InvariantCulture).Replace(".", "")
@@ -430,29 +389,13 @@ Friend Class ResultSet
                 ReDim Preserve mag(15)
                 w.Write(CByte(17)) : w.Write(CByte(If(d < 0, 0, 1))) : w.Write(mag)
             Case Kind.DateTime
-                Dim dt As Date
-                If TypeOf v Is DateOnly Then
-                    dt = CType(v, DateOnly).ToDateTime(TimeOnly.MinValue)
-                ElseIf TypeOf v Is DateTimeOffset Then
-                    dt = CType(v, DateTimeOffset).LocalDateTime
-                Else
-                    dt = CDate(v)
-                    If dt.Kind = DateTimeKind.Utc Then dt = dt.ToLocalTime()
-                End If
+                Dim dt = If(TypeOf v Is DateOnly, CType(v, DateOnly).ToDateTime(TimeOnly.MinValue), CDate(v))
                 Dim days = (dt.Date - New Date(1900, 1, 1)).Days
                 Dim ticks = CLng(Math.Round(dt.TimeOfDay.Ticks * 300.0 / TimeSpan.TicksPerSecond))
                 If ticks >= 300L * 86400 Then days += 1 : ticks = 0
                 w.Write(CByte(8)) : w.Write(days) : w.Write(CUInt(ticks))
-            Case Kind.Text : t.Plp(Encoding.Unicode.GetBytes(AsText(v)))
+            Case Kind.Text : t.Plp(Encoding.Unicode.GetBytes(Convert.ToString(v, CultureInfo.InvariantCulture)))
             Case Kind.Binary : t.Plp(CType(v, Byte()))
         End Select
     End Sub
-
-    Private Shared Function AsText(v As Object) As String
-        If TypeOf v Is String Then Return CStr(v)
-        If TypeOf v Is Array AndAlso Not TypeOf v Is Byte() Then
-            Return "{" & String.Join(",", CType(v, Array).Cast(Of Object)().Select(Function(x) AsText(x))) & "}"
-        End If
-        Return Convert.ToString(v, CultureInfo.InvariantCulture)
-    End Function
 End Class
