@@ -18,7 +18,9 @@ services() {
         runuser -u postgres -- psql -qc "create role obbetor login superuser password 'obbetor'"
     fi
     # Reloaded databases get new type ids: a stand-in that knew the old ones starts afresh.
-    if [ "${1:-}" = --reset ]; then pkill -f 'SqlServer/bin/Release/net10.0/SqlServer.dll' || true; sleep 1; fi
+    if [ "${1:-}" = --reset ] && [ -f /tmp/obbetor-sqlserver.pid ]; then
+        kill "$(cat /tmp/obbetor-sqlserver.pid)" 2>/dev/null && sleep 1 || true
+    fi
     db/load.sh "$@"
     if ! (exec 3<>/dev/tcp/127.0.0.1/$OBBETOR_TDS_PORT) 2>/dev/null; then
         dotnet build stubs/SqlServer -c Release -v q -nologo
