@@ -18,7 +18,6 @@ Public Class frmHelp
         dgvHelp.RowHeadersVisible = False
         dgvHelp.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         dgvHelp.MultiSelect = False
-        dgvHelp.AllowDownOnEnterKey = False
         Me.Controls.Add(dgvHelp)
         Me.Controls.Add(txtFilter)
     End Sub
