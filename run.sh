@@ -15,7 +15,7 @@ services() {
         until pg_isready -q; do sleep 1; done
     fi
     if ! psql -d postgres -c 'select 1' >/dev/null 2>&1; then
-        runuser -u postgres -- psql -qc "create role obbetor login superuser password 'obbetor'"
+        runuser -u postgres -- env -u PGHOST -u PGPORT -u PGUSER -u PGPASSWORD psql -qc "create role obbetor login superuser password 'obbetor'"
     fi
     # Reloaded databases get new type ids: a stand-in that knew the old ones starts afresh.
     if [ "${1:-}" = --reset ] && [ -f /tmp/obbetor-sqlserver.pid ]; then
