@@ -337,6 +337,9 @@ Partial Public Class MDIMain
 
         Try
             'Load all Menu Favorite Items
+            ' Removed on its own first: under Mono, Clear drops the search box's text box from tsFav
+            ' and adding the item back does not restore it.
+            tsFav.Items.Remove(txtSearchMenu)
             tsFav.Items.Clear()
             tsFav.Items.Add(cmdHome)
             tsFav.Items.Add(cmdHelp)

@@ -261,6 +261,10 @@ Partial Public Class MDIMain
         ' The grid licence is set before InitializeComponent creates any grid controls.
         Xceed.Grid.Licenser.LicenseKey = "YOUR-XCEED-GRID-LICENSE-KEY"
         InitializeComponent()
+        ' Under Mono an auto-sized top panel is one row high, which hides tsFav, and a text box in
+        ' a tool strip is only as wide as its text.
+        ToolStripContainer1.TopToolStripPanel.AutoSize = False
+        txtSearchMenu.TextBox.MinimumSize = New Size(250, 0)
     End Sub
 
     Private Sub btnDocuments_Click(sender As Object, e As EventArgs) Handles btnDocuments.Click

@@ -28,7 +28,7 @@ Public Class ActionsTests
                                                                                                     CType(d, frmDocType).lstType.SelectedValue = "GRN"
                                                                                                     CType(d, frmDocType).cmdOK.PerformClick()
                                                                                                 End Sub)
-        Assert.AreEqual("Purchase Documents: the purchase orders and goods receipts on file.", HelpShown(Sub() m.cmdHelp.PerformClick()), "the menu's help where the type has none")
+        Assert.AreEqual("Purchase Documents: the purchase orders and goods receipts on file.", HelpShown(Sub() Ui.Click(m.cmdHelp)), "the menu's help where the type has none")
         Ui.Run(Sub() Item(m.mnuUtility, "Document Search").PerformClick())
         Assert.IsNull(HelpShown(Sub() m.cmdHelp.PerformClick()))
     End Sub

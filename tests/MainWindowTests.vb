@@ -139,7 +139,7 @@ Public Class MainWindowTests
     <Test>
     Public Sub M3_TheSidePanelBuildsEachTreeAndOpensALeaf()
         m = OpenMain()
-        Ui.Run(Sub() m.cmdHome.PerformClick())
+        Ui.Run(Sub() Ui.Click(m.cmdHome))
         Assert.IsFalse(m.SplitContainer1.Panel1Collapsed)
         Assert.AreEqual("Favorites", m.TVW.Nodes(0).Text)
         CollectionAssert.AreEqual({"Customers", "Change Password"}, Captions(m.TVW.Nodes(0).Nodes))
@@ -158,7 +158,7 @@ Public Class MainWindowTests
         CollectionAssert.IsEmpty(Tabs(m), "a branch opens nothing")
         Ui.Run(Sub() Ui.ClickNode(m.TVW.Nodes(0).Nodes("M20")))
         CollectionAssert.AreEqual({"Suppliers"}, Tabs(m))
-        Ui.Run(Sub() m.cmdHome.PerformClick())
+        Ui.Run(Sub() Ui.Click(m.cmdHome))
         Assert.IsTrue(m.SplitContainer1.Panel1Collapsed)
     End Sub
 
@@ -170,31 +170,35 @@ Public Class MainWindowTests
         Ui.Run(Sub() Ui.ClickNode(m.TVW.Nodes(0).Nodes("M20"), MouseButtons.Right))
         Ui.Run(Sub() m.cmdAddToFav.PerformClick())
         CollectionAssert.Contains(Captions(m.tsFav.Items), " Suppliers ")
+        Ui.Run(Sub() Ui.Click(m.txtSearchMenu))
+        Ui.Run(Sub() Ui.Type("Items"))
+        StringAssert.StartsWith("Items", m.txtSearchMenu.Text, "the search box still takes typing")
         Assert.AreEqual(1, CInt(RDB_ReturnVal("select count(*) from rtMenuFavorite where MENU_CD='M20' and MENU_USER='ADMIN'")))
         Ui.Run(Sub() m.cmdRemoveFav.PerformClick())
         CollectionAssert.DoesNotContain(Captions(m.tsFav.Items), " Suppliers ")
         Assert.AreEqual(0, CInt(RDB_ReturnVal("select count(*) from rtMenuFavorite where MENU_CD='M20'")))
 
-        Ui.Fire(m.tsFav.Items("M10"), "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0))
-        Ui.Run(Sub() m.RemoveFromFavoriteToolStripMenuItem.PerformClick())
+        Ui.Run(Sub() Ui.Click(m.tsFav.Items("M10"), 3))
+        Ui.Run(Sub() Ui.Click(m.RemoveFromFavoriteToolStripMenuItem))
         CollectionAssert.DoesNotContain(Captions(m.tsFav.Items), " Customers ")
         RDB_ExecuteNonQuery("insert into rtMenuFavorite values ('M10', 'ADMIN')")
 
-        Ui.Run(Sub() m.tsFav.Items("U10").PerformClick())
+        Ui.Run(Sub() Ui.Click(m.tsFav.Items("U10")))
         Assert.AreEqual(1, Application.OpenForms.OfType(Of RightUTL.frmChangePassword).Count, "a bar button opens its form")
     End Sub
 
     <Test>
     Public Sub M5_SearchOpensTheTypedOrTheLookedUpMenu()
         m = OpenMain()
-        m.txtSearchMenu.Text = "Nothing Like It"
-        m.txtSearchMenu.Focus()
+        Ui.Run(Sub() Ui.Click(m.txtSearchMenu))
+        Ui.Run(Sub() Ui.Type("Nothing Like It"))
         Ui.Run(Sub() Ui.Key("Return"))
         CollectionAssert.IsEmpty(Tabs(m))
-        m.txtSearchMenu.Text = "Sales Invoices(Transactions)"
+        Ui.Run(Sub() Ui.Key("ctrl+a"))
+        Ui.Run(Sub() Ui.Type("Sales Invoices(Transactions)"))
         Ui.Run(Sub() Ui.Key("Return"))
         CollectionAssert.AreEqual({"Sales Invoices(Transactions)(SINV)"}, Tabs(m))
-        m.txtSearchMenu.Focus()
+        Ui.Run(Sub() Ui.Click(m.txtSearchMenu))
         Ui.Run(Sub() Ui.Key("F5"), Sub(d)
                                                  CType(d, frmHelp).txtFilter.Text = "Suppliers"
                                                  Ui.Key("Return")
@@ -206,7 +210,8 @@ Public Class MainWindowTests
     <Test>
     Public Sub M12_TheBIDropdownOpensItsForms()
         m = OpenMain()
-        Ui.Run(Sub() Item(m.cmdBIDisplay, "Sales Analysis").PerformClick())
+        Ui.Run(Sub() Ui.Click(m.cmdBIDisplay))
+        Ui.Run(Sub() Ui.Click(Item(m.cmdBIDisplay, "Sales Analysis")))
         Ui.Run(Sub() Item(m.cmdBIDisplay, "BI Tables").PerformClick())
         CollectionAssert.AreEqual({"Sales Analysis(SINV)", "BI Tables"}, Tabs(m))
         Assert.AreEqual("RTBITool.frmBITablesMaster", m.TabControl1.SelectedTab.Controls(0).GetType.FullName)

@@ -86,6 +86,17 @@ Public Module Ui
         Process.Start("xdotool", "key " & name).WaitForExit()
     End Sub
 
+    ''' <summary>A mouse click (button 1, or 3 for the right one) where the item shows on the screen.</summary>
+    Public Sub Click(ByVal item As ToolStripItem, Optional ByVal button As Integer = 1)
+        Dim p As Drawing.Point = item.Owner.PointToScreen(New Drawing.Point(item.Bounds.X + item.Bounds.Width \ 2, item.Bounds.Y + item.Bounds.Height \ 2))
+        Process.Start("xdotool", String.Format("mousemove {0} {1} click {2}", p.X, p.Y, button)).WaitForExit()
+    End Sub
+
+    ''' <summary>Types text on the keyboard into the focused control.</summary>
+    Public Sub Type(ByVal text As String)
+        Process.Start("xdotool", "type """ & text & """").WaitForExit()
+    End Sub
+
     ''' <summary>Raises an event as a control does on the user's input: its protected On... method.</summary>
     Public Sub Fire(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
         target.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(target, {e})
