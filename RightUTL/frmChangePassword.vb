@@ -33,7 +33,7 @@ Public Class frmChangePassword
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        If UCase(rits_Decrypt(RDB_ReturnText("select USER_PWD from RTUSER where USER_CD=@p0", g_User))) <> UCase(txtOldPwd.Text) Then
+        If rits_Decrypt(RDB_ReturnText("select USER_PWD from RTUSER where USER_CD=@p0", g_User)) <> txtOldPwd.Text Then
             MsgBox("Invalid old password", vbInformation)
             txtOldPwd.Focus()
         ElseIf txtNewPwd.Text = "" OrElse txtNewPwd.Text <> txtConfirmPwd.Text Then

@@ -31,16 +31,15 @@ Partial Public Class MDIMain
         g.Dispose()
     End Sub
     ''' <summary>
-    ''' Removes the selected tab, so it relies on the closed form's tab being the selected one.
+    ''' Removes the closed form's own tab.
     ''' </summary>
     Public Sub MdiChild_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            ' Taken before the selection moves, so it still points at the closing form's tab.
-            Dim pageToRemove As TabPage = TabControl1.SelectedTab
+            Dim pageToRemove As TabPage = CType(sender, Form).Parent
             Dim appendZero As Integer = (TabControl1.SelectedIndex - 1)
-            ' Moves one tab to the left, never below 0. Closing at index 3 selects 2, and closing
-            ' at 1 or 0 selects 0.
-            TabControl1.SelectedIndex = IIf(appendZero > 0, appendZero, 0)
+            ' When that tab is the selected one, the selection moves one tab to the left, never
+            ' below 0. Closing at index 3 selects 2, and closing at 1 or 0 selects 0.
+            If pageToRemove Is TabControl1.SelectedTab Then TabControl1.SelectedIndex = IIf(appendZero > 0, appendZero, 0)
             ' The last remaining tab is never removed.
             If TabControl1.TabPages.Count > 1 Then
                 TabControl1.TabPages.Remove(pageToRemove)
@@ -300,8 +299,8 @@ Partial Public Class MDIMain
             ' Over copies: Mono's collections refuse a change while they are enumerated.
             For Each pageCollection As TabPage In TabControl1.TabPages.Cast(Of TabPage).ToArray
                 For Each ctrl As Control In pageCollection.Controls.Cast(Of Control).ToArray
-                    ' The page is selected before its form closes because MdiChild_Closed removes
-                    ' the selected tab, not the closed form's own tab.
+                    ' The page is selected before its form closes, so the selection moves left
+                    ' as each tab is removed.
                     TabControl1.SelectedTab = pageCollection
                     If TypeOf (ctrl) Is Form Then
                         DirectCast(ctrl, Form).Close()
@@ -376,9 +375,12 @@ Partial Public Class MDIMain
             Xceed.Grid.Licenser.LicenseKey = "<XCEED-GRID-LICENSE-KEY>"
 
             ' g_UserTimePd is in minutes, so 5 gives 300000 ms.
+            ' With no time period (0) the timer is left off.
             Dim Interval As Integer = 60000 * NZ(g_UserTimePd)
-            Timer1.Interval = NZ(Interval)
-            Timer1.Enabled = True
+            If Interval > 0 Then
+                Timer1.Interval = NZ(Interval)
+                Timer1.Enabled = True
+            End If
             ' Runs the first tick now instead of waiting one full interval.
             Timer1_Tick(Nothing, Nothing)
 
@@ -491,9 +493,9 @@ Partial Public Class MDIMain
 
                 If GenDB.RowCount <> 0 Then
                     f.ShowDialog(Me)
-                    GenDB.Dispose()
-                    f.Dispose()
                 End If
+                GenDB.Dispose()
+                f.Dispose()
             Next
         Catch ex As Exception
             'IGNORE ERROR IF NOTIFICATION PAGE IS NOT SET

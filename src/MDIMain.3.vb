@@ -380,7 +380,7 @@ Partial Public Class MDIMain
             If sender.Tag Is Nothing Then Exit Sub
             blnMenuClick = True
             ' Tags use the four-field layout "project;form;group;type", so indexes 1 to 3 must
-            ' exist. Errors are swallowed without a message.
+            ' exist.
             arrParam = sender.Tag.ToString.Split(";")
             If IsNumeric(arrParam(1)) Then
                 OpenMenuItem(CInt(arrParam(1)), arrParam(3))
@@ -399,7 +399,7 @@ Partial Public Class MDIMain
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         ' The flag is reset even after a failure, because the Try block catches everything above.
         blnMenuClick = False

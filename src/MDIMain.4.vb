@@ -198,8 +198,8 @@ Partial Public Class MDIMain
         Try
             frm.TopLevel = True
             frm.StartPosition = FormStartPosition.CenterScreen
-            frm.WindowState = FormWindowState.Maximized
-            frm.FormBorderStyle = FormBorderStyle.None
+            frm.WindowState = FormWindowState.Normal
+            frm.FormBorderStyle = FormBorderStyle.Sizable
             frm.Icon = Me.Icon
             frm.ShowInTaskbar = True
             frm.BringToFront()

@@ -145,15 +145,19 @@ Partial Public Class MDIMain
     btnMasterListing.MouseEnter,
     btnFavorites.MouseEnter, btnTasks.MouseEnter
         ' A new bold font marks the hovered button; the MouseLeave handler sets it back to
-        ' regular.
+        ' regular. The replaced font is disposed.
+        Dim oldFont As Font = CType(sender, System.Windows.Forms.Button).Font
         CType(sender, System.Windows.Forms.Button).Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        oldFont.Dispose()
     End Sub
 
     Private Sub btnMasters_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMasters.MouseLeave _
         , btnTransactions.MouseLeave, btnReports.MouseLeave, btnUtilities.MouseLeave, btnInBox.MouseLeave,
     btnMasterListing.MouseLeave,
     btnFavorites.MouseLeave, btnTasks.MouseLeave
+        Dim oldFont As Font = CType(sender, System.Windows.Forms.Button).Font
         CType(sender, System.Windows.Forms.Button).Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        oldFont.Dispose()
     End Sub
     ''' <summary>
     ''' Rebuilds the tree under one root for the given key. Imdindex is the image used for the root
@@ -331,6 +335,7 @@ Partial Public Class MDIMain
             End If
             tScoNode.Expand()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
         CloseDataReader(dr)
         ' Alerts is added as a second root even when the inbox query fails.
@@ -417,6 +422,7 @@ Partial Public Class MDIMain
             End If
             tScoNode.Expand()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -456,9 +462,10 @@ Partial Public Class MDIMain
             ' The tab Tag needs at least two ";" parts. A missing or shorter tag throws, the error
             ' is swallowed, and no help opens.
             s = tabPage.Tag.ToString().Split(";")
-            ' The help form is shown only when DisplayHelp returns True; otherwise it is disposed.
+            ' The help form is shown only when DisplayHelp returns True; it is disposed either way.
             If HelpF.DisplayHelp(s(0), tabPage.Text, s(1)) Then
                 HelpF.ShowDialog()
+                HelpF.Dispose()
             Else
                 HelpF.Dispose()
             End If

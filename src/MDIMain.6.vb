@@ -64,7 +64,7 @@ Partial Public Class MDIMain
 
             objTN.Expand()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -241,7 +241,7 @@ Partial Public Class MDIMain
                 FavItm = Nothing
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -358,7 +358,7 @@ Partial Public Class MDIMain
             ' dtM is disposed only after all nodes have been built from it.
             dtM.Dispose()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub

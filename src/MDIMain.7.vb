@@ -19,7 +19,10 @@ Partial Public Class MDIMain
             ' Opening the same MenuID and TTType again replaces the existing tab rather than
             ' adding a second one.
             If Me.TabControl1.TabPages.ContainsKey(MenuID & TTType) Then
-                Me.TabControl1.TabPages.Remove(Me.TabControl1.TabPages(MenuID & TTType))
+                Dim oldTab As TabPage = Me.TabControl1.TabPages(MenuID & TTType)
+                Me.TabControl1.TabPages.Remove(oldTab)
+                ' The replaced tab's form goes with it.
+                oldTab.Dispose()
             End If
             ' This is checked after any replaced tab is removed. With 20 tabs open a new one still
             ' opens as the 21st; with 21 or more it is refused.
@@ -255,10 +258,12 @@ Partial Public Class MDIMain
                         ' visible tab.
                         OpenTaskForm(WF, frmModeraul, "", "Tasks")
                         WF.displaydoc(NS(row("taskID")))
+                        blnMenuClick = False
                         Exit Sub
                     Next
                 Else : WF.displaydoc("")
                 End If
+                blnMenuClick = False
                 Exit Sub
             End If
         Catch ex As Exception
@@ -397,6 +402,7 @@ Partial Public Class MDIMain
                 RemoveHandler TXT.Leave, AddressOf txtDGCD_Leave
                 RemoveHandler TXT.KeyDown, AddressOf txtDGCD_KeyDown
                 RemoveHandler TXT.TextChanged, AddressOf txtDGCD_TextChanged
+                RemoveHandler TXT.ReadOnlyChanged, AddressOf txtDGCD_ReadOnlyChanged
                 If blnEnter = True Then
                     If Not DGV.CurrentCell Is Nothing Then
                         ' Only the first column of the chosen row is copied, and only when it is

@@ -163,6 +163,7 @@ Partial Public Class MDIMain
             Me.txtSearchMenu.AutoCompleteSource = AutoCompleteSource.CustomSource
             Me.txtSearchMenu.AutoCompleteCustomSource = colSource
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -220,7 +221,7 @@ Partial Public Class MDIMain
             Me.txtSearchMenu.Text = ""
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         Me.Cursor = Cursors.Default
         Me.txtSearchMenu.Enabled = True

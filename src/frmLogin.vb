@@ -98,6 +98,11 @@ Public Class frmLogin
                 Dim userIdentity As WindowsIdentity = WindowsIdentity.GetCurrent()
                 Dim login As String = userIdentity.Name.Substring(userIdentity.Name.IndexOf("\") + 1)
                 txtUserId.Text = login
+                ' Only an application user of that name signs in this way.
+                If RDB_ReturnText("SELECT USER_CD FROM RTUSER WHERE USER_CD=@p0 and user_cat='U'", login) = "" Then
+                    MsgBox("Invalid user id", vbInformation, "Message - " & Application.ProductName)
+                    Exit Sub
+                End If
                 g_User = UCase(login)
             Else
                 'Authenticate User
@@ -155,7 +160,7 @@ Public Class frmLogin
 
             If RholdRs.HasRows = True Then
                 Do While RholdRs.Read = True
-                    If UCase(rits_Decrypt(NS(RholdRs("USER_PWD")))) = UCase(Pwd) Then
+                    If rits_Decrypt(NS(RholdRs("USER_PWD"))) = Pwd Then
                         RholdRs.Close()
                         RholdRs = Nothing
                         Return True
@@ -191,6 +196,7 @@ Public Class frmLogin
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Application.Exit()
+                Exit Sub
             End Try
             dtCom.Columns.Add("ComDB")
             dtCom.Columns.Add("ComName")
@@ -208,6 +214,7 @@ Public Class frmLogin
                     End If
                 End If
             Loop
+            sr.Close()
             dtCom.AcceptChanges()
             If dtCom.Rows.Count > 0 Then
                 cmbCompany.Items.Clear()
@@ -235,8 +242,9 @@ Public Class frmLogin
     End Function
 
     Private Sub loadFinYearCombo()
+        Dim RholdRs As SqlClient.SqlDataReader = Nothing
         Try
-            Dim RholdRs As SqlClient.SqlDataReader = RDB_GetDataReader("select * from rtyear where yr_status <> 'N' order by yr_st desc")
+            RholdRs = RDB_GetDataReader("select * from rtyear where yr_status <> 'N' order by yr_st desc")
             cmbFinYear.Items.Clear()
             If RholdRs.HasRows = True Then
                 Do While RholdRs.Read = True
@@ -247,6 +255,8 @@ Public Class frmLogin
             RholdRs.Close()
             RholdRs = Nothing
         Catch ex As Exception
+            CloseDataReader(RholdRs)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -93,6 +93,8 @@ Public Class LoginTests
         f.txtUserId.Text = "ADMIN"
         f.txtPwd.Text = "wrong"
         CollectionAssert.AreEqual({"Invalid password"}, Ui.Run(Sub() f.cmdSignIn.PerformClick()))
+        f.txtPwd.Text = "ADMIN"
+        CollectionAssert.AreEqual({"Invalid password"}, Ui.Run(Sub() f.cmdSignIn.PerformClick()), "the password's case counts")
         Assert.IsEmpty(g_User)
     End Sub
 
@@ -133,11 +135,18 @@ Public Class LoginTests
         f.cmb_Auth.SelectedItem = "Windows Authentication"
         Assert.AreEqual(Environment.UserName, f.txtUserId.Text)
         Assert.IsFalse(f.txtUserId.Enabled Or f.txtPwd.Enabled)
+        CollectionAssert.AreEqual({"Invalid user id"}, Ui.Run(Sub() f.cmdSignIn.PerformClick()), "the system user is not an application user")
+        Assert.IsEmpty(g_User)
+        RDB_ExecuteNonQuery("insert into RTUSER (USER_CD, USER_CAT) values (@p0, 'U')", Environment.UserName)
         Dim asked As Boolean
-        Ui.Run(Sub() f.cmdSignIn.PerformClick(), Sub(d)
-                                                      asked = TypeOf d Is frmRegistration
-                                                      d.Close()
-                                                  End Sub)
+        Try
+            Ui.Run(Sub() f.cmdSignIn.PerformClick(), Sub(d)
+                                                          asked = TypeOf d Is frmRegistration
+                                                          d.Close()
+                                                      End Sub)
+        Finally
+            RDB_ExecuteNonQuery("delete from RTUSER where USER_CD=@p0", Environment.UserName)
+        End Try
         Assert.AreEqual(UCase(Environment.UserName), g_User)
         Assert.IsTrue(asked, "the licence check comes next")
         f.cmb_Auth.SelectedItem = "ObbeTor Authentication"

@@ -56,8 +56,14 @@ Public Class MainWindowTests
             wsgCompanyExpDate = Today.AddDays(5)
             CollectionAssert.AreEqual({"Expiry date comming (" & Today.AddDays(5) & "), Please contact Fabrikam Software."}, Ui.Run(Sub() m.Show()), "no version check from the ERP's DLL folder")
             CollectionAssert.Contains(Captions(m.StatusBar.Items), "|  Exp. Date : " & Today.AddDays(5))
+            CloseAll()
+            RDB_ExecuteNonQuery("update acparam set PARAM_VALUE='0.4' where PARAM_KEY='USERTIMEPD'")
+            m = OpenMain()
+            Assert.IsTrue(m.Visible, "a time period under a minute leaves the timer off")
         Finally
             RDB_ExecuteNonQuery("update acparam set PARAM_VALUE='1.0.0.0' where PARAM_KEY in ('TormeVanVER','ObbeTorVER')")
+            RDB_ExecuteNonQuery("update acparam set PARAM_VALUE='5' where PARAM_KEY='USERTIMEPD'")
+            g_UserTimePd = 5
         End Try
     End Sub
 
@@ -72,7 +78,12 @@ Public Class MainWindowTests
         Ui.Run(Sub() Item(m.mnuUtility, "Document Search").PerformClick())
         CollectionAssert.AreEqual({"Document Search"}, Tabs(m), "the same item again selects its tab")
         Assert.AreSame(page, m.TabControl1.SelectedTab)
+        Ui.Run(Sub() Item(m.mnuMasters, "Customers").PerformClick())
+        Dim other As TabPage = m.TabControl1.SelectedTab
         Ui.Run(Sub() CType(page.Controls(0), Form).Close())
+        CollectionAssert.AreEqual({"Customers"}, Tabs(m), "closing a form removes its own tab, selected or not")
+        Assert.AreSame(other, m.TabControl1.SelectedTab)
+        Ui.Run(Sub() CType(other.Controls(0), Form).Close())
         CollectionAssert.IsEmpty(Tabs(m), "closing the form removes its tab")
     End Sub
 
@@ -87,8 +98,10 @@ Public Class MainWindowTests
         Ui.Run(Sub() Item(m.mnuTransactions, "Document Browser").PerformClick())
         Dim windows = Application.OpenForms.OfType(Of RightUTL.frmDocumentSearch).ToList
         Assert.AreEqual(2, windows.Count)
-        Assert.IsTrue(windows.All(Function(w) w.TopLevel And w.Visible And w.ShowInTaskbar And w.FormBorderStyle = FormBorderStyle.None))
+        Assert.IsTrue(windows.All(Function(w) w.TopLevel And w.Visible And w.ShowInTaskbar))
         Assert.AreEqual("DRAFT;LEAVE;T30", windows(0).Tag)
+        Assert.AreEqual({FormWindowState.Normal, FormBorderStyle.Sizable}, {windows(0).WindowState, windows(0).FormBorderStyle}, "Window")
+        Assert.AreEqual(FormBorderStyle.None, windows(1).FormBorderStyle, "FullScreen")
         CollectionAssert.IsEmpty(Tabs(m))
     End Sub
 

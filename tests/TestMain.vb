@@ -11,10 +11,13 @@ Imports NUnit.Framework.Internal
 Public Module TestMain
     ' NUnit captures Console.Out while tests run: reports go to the process's own output.
     Private ReadOnly Out As IO.TextWriter = Console.Out
+    Private Finished As Boolean
 
     <STAThread>
     Public Function Main(ByVal args() As String) As Integer
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+        ' The program's End (exit code 0) in a test must not pass for a finished run.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not Finished Then Environment.FailFast("The program ended the test run")
         Dim runner As New NUnitTestAssemblyRunner(New DefaultTestAssemblyBuilder())
         runner.Load(GetType(TestMain).Assembly, New Dictionary(Of String, Object) From {{"NumberOfTestWorkers", 0}})
         Dim filter As TestFilter = TestFilter.Empty
@@ -24,6 +27,7 @@ Public Module TestMain
         GC.Collect()
         GC.WaitForPendingFinalizers()
         Console.WriteLine("{0} passed, {1} failed", result.PassCount, result.FailCount)
+        Finished = True
         Return result.FailCount
     End Function
 
