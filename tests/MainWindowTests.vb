@@ -63,7 +63,6 @@ Public Class MainWindowTests
         Finally
             RDB_ExecuteNonQuery("update acparam set PARAM_VALUE='1.0.0.0' where PARAM_KEY in ('TormeVanVER','ObbeTorVER')")
             RDB_ExecuteNonQuery("update acparam set PARAM_VALUE='5' where PARAM_KEY='USERTIMEPD'")
-            g_UserTimePd = 5
         End Try
     End Sub
 
