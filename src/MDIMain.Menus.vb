@@ -382,17 +382,17 @@ Partial Public Class MDIMain
             ' Tags use the four-field layout "project;form;group;type", so indexes 1 to 3 must
             ' exist.
             arrParam = sender.Tag.ToString.Split(";")
-            If IsNumeric(arrParam(1)) Then
-                OpenMenuItem(CInt(arrParam(1)), arrParam(3))
+            If IsNumeric(arrParam(conMnuFormName)) Then
+                OpenMenuItem(CInt(arrParam(conMnuFormName)), arrParam(conMnuTTType))
             ElseIf arrParam.Count > 1 Then
-                frm = GetDLLForm(arrParam(1), arrParam(0))
+                frm = GetDLLForm(arrParam(conMnuFormName), arrParam(conMnuProject))
                 If frm IsNot Nothing Then
                     ' A TT type takes priority over a group. With neither, the form opens
                     ' unfiltered.
-                    If arrParam(3) <> "" Then
-                        OpenForm(frm, sender.name, arrParam(3), sender.Text)
-                    ElseIf arrParam(2) <> "" Then
-                        OpenFormByGroup(frm, arrParam(2), sender.name, sender.text)
+                    If arrParam(conMnuTTType) <> "" Then
+                        OpenForm(frm, sender.name, arrParam(conMnuTTType), sender.Text)
+                    ElseIf arrParam(conMnuTTGroup) <> "" Then
+                        OpenFormByGroup(frm, arrParam(conMnuTTGroup), sender.name, sender.text)
                     Else
                         OpenForm(frm, sender.name, "", sender.text)
                     End If

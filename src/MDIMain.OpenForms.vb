@@ -16,21 +16,21 @@ Partial Public Class MDIMain
             ' is shown at the message box below.
             strAction = sender.tag.ToString.Split(";"c)
 
-            If IsNumeric(strAction(1)) Then
+            If IsNumeric(strAction(conMnuFormName)) Then
                 'Open Direct Menu
-                OpenMenuItem(CInt(strAction(1)), strAction(3))
+                OpenMenuItem(CInt(strAction(conMnuFormName)), strAction(conMnuTTType))
             Else
                 'Open Form
-                Dim frm As Form = RightCLS.MdlGeneral.GetDLLForm(strAction(1), strAction(0))
+                Dim frm As Form = RightCLS.MdlGeneral.GetDLLForm(strAction(conMnuFormName), strAction(conMnuProject))
                 If Not (frm Is Nothing) Then
 
                     ' A fixed document type in the tag wins over a group. The type chooser only
                     ' appears when a group is given and no type is.
-                    If strAction(3) <> "" Then
-                        OpenForm(frm, sender.name, strAction(3), sender.Text)
-                    ElseIf strAction(2) <> "" Then
+                    If strAction(conMnuTTType) <> "" Then
+                        OpenForm(frm, sender.name, strAction(conMnuTTType), sender.Text)
+                    ElseIf strAction(conMnuTTGroup) <> "" Then
                         ' MENU DIRECT TO TYPE
-                        OpenFormByGroup(frm, strAction(2), sender.name, sender.text)
+                        OpenFormByGroup(frm, strAction(conMnuTTGroup), sender.name, sender.text)
                     Else
                         OpenForm(frm, sender.name, "", sender.Text)
                     End If

@@ -198,18 +198,18 @@ Partial Public Class MDIMain
             strParam = Dr(0)("MenuTag").ToString.Split(";"c)
             ' A numeric form field is treated as a menu item id, and anything else as a form name
             ' loaded from the project's DLL.
-            If IsNumeric(strParam(1)) Then
-                OpenMenuItem(CInt(strParam(1)), strParam(3))
+            If IsNumeric(strParam(conMnuFormName)) Then
+                OpenMenuItem(CInt(strParam(conMnuFormName)), strParam(conMnuTTType))
             Else
-                fc = GetDLLForm(strParam(1), strParam(0))
+                fc = GetDLLForm(strParam(conMnuFormName), strParam(conMnuProject))
 
                 If fc IsNot Nothing Then
-                    ' A non-empty type in field 3 takes precedence over the group in field 2.
-                    If strParam(3) <> "" Then
-                        Me.OpenForm(fc, Dr(0)("MenuDesc"), strParam(3), Dr(0)("MenuDesc"))
+                    ' A non-empty type takes precedence over the group.
+                    If strParam(conMnuTTType) <> "" Then
+                        Me.OpenForm(fc, Dr(0)("MenuDesc"), strParam(conMnuTTType), Dr(0)("MenuDesc"))
                     Else
-                        If strParam(2) <> "" Then
-                            Me.OpenFormByGroup(fc, strParam(2), Dr(0)("MenuDesc"), Dr(0)("MenuDesc"))
+                        If strParam(conMnuTTGroup) <> "" Then
+                            Me.OpenFormByGroup(fc, strParam(conMnuTTGroup), Dr(0)("MenuDesc"), Dr(0)("MenuDesc"))
                         Else
                             Me.OpenForm(fc, Dr(0)("MenuDesc"), "", Dr(0)("MenuDesc"))
                         End If

@@ -102,19 +102,19 @@ Partial Public Class MDIMain
                         Exit Sub
                     Else
                         ' A numeric form field opens a menu item by number. Master-listing leaves
-                        ' carry ";999;;TYPE", so s(1) is "999" and s(3) is the transaction type.
-                        If IsNumeric(s(1)) Then
-                            OpenMenuItem(s(1), s(3))
+                        ' carry ";999;;TYPE": form field "999", then the transaction type.
+                        If IsNumeric(s(conMnuFormName)) Then
+                            OpenMenuItem(s(conMnuFormName), s(conMnuTTType))
                         Else
-                            m = GetDLLForm(s(1), s(0))
+                            m = GetDLLForm(s(conMnuFormName), s(conMnuProject))
                             If m Is Nothing = False Then
                                 ' A transaction type takes priority over a group; with neither,
                                 ' the form opens unfiltered.
-                                If s(3) <> "" Then
-                                    OpenForm(m, TVW.SelectedNode.Name, s(3), TVW.SelectedNode.Text)
+                                If s(conMnuTTType) <> "" Then
+                                    OpenForm(m, TVW.SelectedNode.Name, s(conMnuTTType), TVW.SelectedNode.Text)
                                 Else
-                                    If s(2) <> "" Then
-                                        OpenFormByGroup(m, s(2), TVW.SelectedNode.Name, TVW.SelectedNode.Text)
+                                    If s(conMnuTTGroup) <> "" Then
+                                        OpenFormByGroup(m, s(conMnuTTGroup), TVW.SelectedNode.Name, TVW.SelectedNode.Text)
                                     Else
                                         OpenForm(m, TVW.SelectedNode.Name, "", TVW.SelectedNode.Text)
                                     End If
