@@ -36,10 +36,10 @@ Partial Public Class MDIMain
     Public Sub MdiChild_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Dim pageToRemove As TabPage = CType(sender, Form).Parent
-            Dim appendZero As Integer = (TabControl1.SelectedIndex - 1)
+            Dim leftIndex As Integer = (TabControl1.SelectedIndex - 1)
             ' When that tab is the selected one, the selection moves one tab to the left, never
             ' below 0. Closing at index 3 selects 2, and closing at 1 or 0 selects 0.
-            If pageToRemove Is TabControl1.SelectedTab Then TabControl1.SelectedIndex = IIf(appendZero > 0, appendZero, 0)
+            If pageToRemove Is TabControl1.SelectedTab Then TabControl1.SelectedIndex = IIf(leftIndex > 0, leftIndex, 0)
             ' The last remaining tab is never removed.
             If TabControl1.TabPages.Count > 1 Then
                 TabControl1.TabPages.Remove(pageToRemove)

@@ -240,7 +240,7 @@ Partial Public Class MDIMain
                 RegisterToolStripMenuItem.Visible = False
             End If
 
-            ' dtMenu must be loaded before childMenu, MasterListingMenu or ChileItem run, because
+            ' dtMenu must be loaded before childMenu, MasterListingMenu or ChildItem run, because
             ' they all filter it.
             dtMenu = RDB_GetDataTable("select * from dbo.rtfn_UserMenu('" & Replace(g_User, "'", "''") & "')", "")
             ' A top-level menu is hidden when the user has no direct child under its key.
@@ -405,7 +405,7 @@ Partial Public Class MDIMain
         blnMenuClick = False
     End Sub
 
-    Private Sub ChileItem(ByVal mnuItem As TreeNode, ByVal ParentKey As String)
+    Private Sub ChildItem(ByVal mnuItem As TreeNode, ByVal ParentKey As String)
         Dim dtCMenuItem As DataRow()
         Dim drCMenuItem As DataRow
         Dim treeCMenuItem As TreeNode
@@ -418,7 +418,7 @@ Partial Public Class MDIMain
                     treeCMenuItem.Name = drCMenuItem("MENU_CD").ToString
                     treeCMenuItem.Text = drCMenuItem("MENU_Name").ToString
                     If dtMenu.Select("MENU_ParentMenu='" & drCMenuItem("MENU_CD").ToString & "'").Count > 0 Then
-                        ChileItem(treeCMenuItem, drCMenuItem("MENU_CD").ToString)
+                        ChildItem(treeCMenuItem, drCMenuItem("MENU_CD").ToString)
                         ' Branch nodes take their parent's images, and leaves always use images 7
                         ' and 8.
                         treeCMenuItem.ImageIndex = mnuItem.ImageIndex

@@ -242,8 +242,8 @@ Partial Public Class MDIMain
                 tsNotify.Name = "ForNotifications"
                 Dim tsApprove As New ToolStripMenuItem
                 tsApprove.Name = "ForApproval"
-                Dim tsTasks As New ToolStripMenuItem
-                tsTasks.Name = "ForJobTask"
+                Dim tsJobTasks As New ToolStripMenuItem
+                tsJobTasks.Name = "ForJobTask"
                 While dr.Read
                     Dim ts As New ToolStripMenuItem
 
@@ -273,7 +273,7 @@ Partial Public Class MDIMain
                             tasktype = "Completed"
                         End If
                         ts.Tag = dr("th_doc_type") & "," & tasktype
-                        tsTasks.DropDownItems.Add(ts)
+                        tsJobTasks.DropDownItems.Add(ts)
                         intTaskNumbers += NZ(dr("docnos"))
                     End If
                 End While
@@ -291,8 +291,8 @@ Partial Public Class MDIMain
                 End If
 
                 If intTaskNumbers > 0 Then
-                    tsTasks.Text = "Job Tasks (" & intTaskNumbers & ")"
-                    tsInBox.DropDownItems.Add(tsTasks)
+                    tsJobTasks.Text = "Job Tasks (" & intTaskNumbers & ")"
+                    tsInBox.DropDownItems.Add(tsJobTasks)
                 End If
 
                 tsInBox.Text = "Inbox (" & (intApp + intNotify + intTaskNumbers) & ")"

@@ -160,37 +160,37 @@ Partial Public Class MDIMain
         oldFont.Dispose()
     End Sub
     ''' <summary>
-    ''' Rebuilds the tree under one root for the given key. Imdindex is the image used for the root
+    ''' Rebuilds the tree under one root for the given key. ImgIndex is the image used for the root
     ''' and its folders.
     ''' </summary>
-    Private Sub MenuButtonClick(ByVal pKey As String, ByVal Imdindex As Integer)
+    Private Sub MenuButtonClick(ByVal pKey As String, ByVal ImgIndex As Integer)
         Try
             TVW.Nodes.Clear()
-            Dim tScoNode As New TreeNode
-            tScoNode.Name = pKey
+            Dim rootNode As New TreeNode
+            rootNode.Name = pKey
             ' Any other key leaves the root text empty.
             Select Case pKey
                 Case "MAS"
-                    tScoNode.Text = "Masters"
+                    rootNode.Text = "Masters"
                 Case "TRN"
-                    tScoNode.Text = "Transactions"
+                    rootNode.Text = "Transactions"
                 Case "UTL"
-                    tScoNode.Text = "Utilities"
+                    rootNode.Text = "Utilities"
                 Case "RPT"
-                    tScoNode.Text = "Reports"
+                    rootNode.Text = "Reports"
             End Select
-            tScoNode.ImageIndex = Imdindex
-            tScoNode.SelectedImageIndex = Imdindex
-            TVW.Nodes.Add(tScoNode)
+            rootNode.ImageIndex = ImgIndex
+            rootNode.SelectedImageIndex = ImgIndex
+            TVW.Nodes.Add(rootNode)
             Dim dr As DataRow
             For Each dr In dtMenu.Select("MENU_ParentMenu='" & pKey & "'")
                 Dim mnuItem As New TreeNode
                 mnuItem.Name = dr("MENU_CD").ToString()
                 mnuItem.Text = dr("MENU_Name").ToString()
                 If dtMenu.Select("MENU_ParentMenu='" & dr("MENU_CD").ToString() & "'").Count > 0 Then
-                    ChileItem(mnuItem, dr("MENU_CD").ToString())
-                    mnuItem.ImageIndex = Imdindex
-                    mnuItem.SelectedImageIndex = Imdindex
+                    ChildItem(mnuItem, dr("MENU_CD").ToString())
+                    mnuItem.ImageIndex = ImgIndex
+                    mnuItem.SelectedImageIndex = ImgIndex
                 Else
                     ' Leaf tag layout is project;form;group;type, split on ";" when the node is
                     ' clicked.
@@ -200,11 +200,11 @@ Partial Public Class MDIMain
                 End If
                 ' Folders with no children and items with no form name are left out of the tree.
                 If mnuItem.Nodes.Count > 0 Or dr("MENU_FormName").ToString() <> "" Then
-                    tScoNode.Nodes.Add(mnuItem)
+                    rootNode.Nodes.Add(mnuItem)
                 End If
 
             Next
-            tScoNode.Expand()
+            rootNode.Expand()
         Catch ex As Exception
         End Try
     End Sub
@@ -263,12 +263,12 @@ Partial Public Class MDIMain
         Dim dr As SqlClient.SqlDataReader = Nothing
         TVW.Nodes.Clear()
         Try
-            Dim tScoNode As New TreeNode
-            tScoNode.Name = "InBox"
-            tScoNode.Text = "Inbox"
-            tScoNode.ImageIndex = 6
-            tScoNode.SelectedImageIndex = 8
-            TVW.Nodes.Add(tScoNode)
+            Dim rootNode As New TreeNode
+            rootNode.Name = "InBox"
+            rootNode.Text = "Inbox"
+            rootNode.ImageIndex = 6
+            rootNode.SelectedImageIndex = 8
+            TVW.Nodes.Add(rootNode)
             Dim NotificationCnt As Integer = 0
             Dim AppCnt As Integer = 0
             Dim JobtasksCnt As Integer = 0
@@ -321,19 +321,19 @@ Partial Public Class MDIMain
                 CloseDataReader(dr)
                 If AppCnt > 0 Then
                     mnuItemApp.Text = "For Approval (" & AppCnt & ")"
-                    tScoNode.Nodes.Add(mnuItemApp)
+                    rootNode.Nodes.Add(mnuItemApp)
                 End If
 
                 If NotificationCnt > 0 Then
                     mnuItemN.Text = "Notifications (" & NotificationCnt & ")"
-                    tScoNode.Nodes.Add(mnuItemN)
+                    rootNode.Nodes.Add(mnuItemN)
                 End If
                 If JobtasksCnt > 0 Then
                     mnuItemJTask.Text = "Job Tasks (" & JobtasksCnt & ")"
-                    tScoNode.Nodes.Add(mnuItemJTask)
+                    rootNode.Nodes.Add(mnuItemJTask)
                 End If
             End If
-            tScoNode.Expand()
+            rootNode.Expand()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -373,13 +373,13 @@ Partial Public Class MDIMain
 
     Private Sub NotificationTree()
         Try
-            Dim tScoNode As New TreeNode
-            tScoNode.Name = "Alerts"
-            tScoNode.Text = "Alerts"
-            tScoNode.ImageIndex = 6
-            tScoNode.SelectedImageIndex = 8
-            tScoNode.ForeColor = Drawing.Color.Navy
-            TVW.Nodes.Add(tScoNode)
+            Dim rootNode As New TreeNode
+            rootNode.Name = "Alerts"
+            rootNode.Text = "Alerts"
+            rootNode.ImageIndex = 6
+            rootNode.SelectedImageIndex = 8
+            rootNode.ForeColor = Drawing.Color.Navy
+            TVW.Nodes.Add(rootNode)
             Dim sql As String
             ' Style 103 formats the date as dd/mm/yyyy text.
             sql = "SELECT TT_DESC,TH_DOC_TY,TH_DOC_NO,TH_DATETIME=CONVERT(VARCHAR,TH_DATETIME,103),TH_REMARKS,TH_FROM_USER,TH_SUBJECT "
@@ -416,11 +416,11 @@ Partial Public Class MDIMain
                             TVNdtl.ForeColor = Drawing.Color.Navy
                             TVNrec.Nodes.Add(TVNdtl)
                         Next
-                        tScoNode.Nodes.Add(TVNrec)
+                        rootNode.Nodes.Add(TVNrec)
                     Next
                 End With
             End If
-            tScoNode.Expand()
+            rootNode.Expand()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -429,12 +429,12 @@ Partial Public Class MDIMain
     Private Sub btnFavorites_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFavorites.Click
         Try
             TVW.Nodes.Clear()
-            Dim tScoNode As New TreeNode
-            tScoNode.Name = "Favorites"
-            tScoNode.Text = "Favorites"
-            tScoNode.ImageIndex = 8
-            tScoNode.SelectedImageIndex = 8
-            TVW.Nodes.Add(tScoNode)
+            Dim rootNode As New TreeNode
+            rootNode.Name = "Favorites"
+            rootNode.Text = "Favorites"
+            rootNode.ImageIndex = 8
+            rootNode.SelectedImageIndex = 8
+            TVW.Nodes.Add(rootNode)
             Dim dt As DataTable
             ' Favourites use the same four-part tag as menu leaves, so a click opens them the same
             ' way.
@@ -446,10 +446,10 @@ Partial Public Class MDIMain
                 mnuItem.Tag = dr("MENU_ERPProject").ToString() & ";" & dr("MENU_FormName").ToString & ";" & dr("MENU_TTGroup").ToString & ";" & dr("MENU_TTType").ToString()
                 mnuItem.ImageIndex = 7
                 mnuItem.SelectedImageIndex = 8
-                tScoNode.Nodes.Add(mnuItem)
+                rootNode.Nodes.Add(mnuItem)
             Next
             TVW.ExpandAll()
-            tScoNode.Expand()
+            rootNode.Expand()
         Catch ex As Exception
         End Try
     End Sub

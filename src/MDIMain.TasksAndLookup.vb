@@ -234,7 +234,7 @@ Partial Public Class MDIMain
             ' Tags are built in RefreshTask as "TT_CD;OPENTASKS;OPEN" or
             ' "TT_CD;TASKSTODO;<group>". Any other shape is ignored.
             If v.Length = 3 Then '(TT_CD,open tasks/tasks to do,Open/Overdue..)
-                Dim frmModeraul As String = ReadParam("TSKMENU") 'Forms which has to be opened as modaul form(forceClose) should be set into params_master(PARM_DES='TSKMENU')..
+                Dim tskMenuID As String = ReadParam("TSKMENU") 'Forms which has to be opened as modaul form(forceClose) should be set into params_master(PARM_DES='TSKMENU')..
 
                 Dim Taskdt As New DataTable
                 Dim WF As New frmTaskUpdation
@@ -256,7 +256,7 @@ Partial Public Class MDIMain
                         WF.TaskDocs_Dt = Taskdt
                         ' The form is opened before displaydoc runs, so the document loads into a
                         ' visible tab.
-                        OpenTaskForm(WF, frmModeraul, "", "Tasks")
+                        OpenTaskForm(WF, tskMenuID, "", "Tasks")
                         WF.displaydoc(NS(row("taskID")))
                         blnMenuClick = False
                         Exit Sub
