@@ -536,9 +536,8 @@ Partial Public Class MDIMain
         Try
 
             ' The form must stop being top-level before it can be hosted inside a tab.
-            ' FormBorderStyle 0 is None.
             frm.TopLevel = False
-            frm.FormBorderStyle = 0
+            frm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
             frm.BringToFront()
             frm.WindowState = System.Windows.Forms.FormWindowState.Maximized
             ' When the tab is not added, the form is closed and disposed here so it is not left

@@ -378,7 +378,7 @@ Partial Public Class MDIMain
             ' With no time period (0) the timer is left off.
             Dim Interval As Integer = 60000 * NZ(g_UserTimePd)
             If Interval > 0 Then
-                Timer1.Interval = NZ(Interval)
+                Timer1.Interval = Interval
                 Timer1.Enabled = True
             End If
             ' Runs the first tick now instead of waiting one full interval.

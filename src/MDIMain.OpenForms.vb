@@ -73,7 +73,6 @@ Partial Public Class MDIMain
 
             If DocType = "" Then
                 frmDocType.TTGroup = TTGroup
-                DocType = ""
                 ' This is cleared before the dialog, so cancelling leaves DocType empty and
                 ' nothing opens.
                 wsgFind = ""

@@ -350,7 +350,6 @@ Partial Public Class MDIMain
             Dim txt() As String = Value.Split(" ")
             Dim txt1 As String
             Dim LstLen As Integer = 0
-            LstLen = 0
             For Each txt1 In txt
 
                 ' Only word lengths are counted, not the joining spaces. Words of 10, 10 and 10

@@ -3,7 +3,6 @@ Imports RightCLS
 Imports RightCLS.MdlGeneral
 Imports System.Data.SqlClient
 Imports RightCLS.mdlDBAccess
-Imports RightCLS.GetDocuments
 Imports System.Drawing.Printing
 Imports RightUTL
 
@@ -46,7 +45,7 @@ Partial Public Class MDIMain
             ' TTType is replaced only after tb.Name and both Tags are built, so the tab key keeps
             ' the code as passed in. The query returns empty for MAS-group or unknown codes, and
             ' then no "(code)" suffix is shown.
-            TTType = rDB_ReturnText("SELECT TT_CD FROM INTT WHERE TT_CD='" & Replace(TTType, "'", "''") & "' AND TT_GROUP<>'MAS'")
+            TTType = RDB_ReturnText("SELECT TT_CD FROM INTT WHERE TT_CD='" & Replace(TTType, "'", "''") & "' AND TT_GROUP<>'MAS'")
 
             '4 spaces are added after the text to create a gap for the mousepointer so that the close button could be clicked easily
             tb.Text = Title & IIf(TTType = "", "    ", "(" & TTType & ")    ")
@@ -128,7 +127,7 @@ Partial Public Class MDIMain
 
             tsTasks.DropDownItems.Clear()
 
-            dr = rdb_GetDataReader("rtsp_MyTasksInbox '" & Replace(g_User, "'", "''") & "','" & SD(Now()) & "'")
+            dr = RDB_GetDataReader("rtsp_MyTasksInbox '" & Replace(g_User, "'", "''") & "','" & SD(Now()) & "'")
             If dr.HasRows Then
                 Dim m_MenuItem1 As New ToolStripMenuItem() 'OPEN MENU
                 m_MenuItem1.Name = "OPEN"
@@ -242,7 +241,7 @@ Partial Public Class MDIMain
                 WF.PnlColspd = False
                 ' OPEN tasks are shown read-only; every due-date group opens in edit mode.
                 If v(2) = "OPEN" Then WF.InEditMode = False Else WF.InEditMode = True
-                Taskdt = rDB_GetDataTable("dbo.rtsp_MyTaskDocuments  '" & Replace(g_User, "'", "''") & "','" & Replace(v(0), "'", "''") & "','" & Replace(v(1), "'", "''") & "','" & Replace(v(2), "'", "''") & "','" & SD(Now) & "' ", "")
+                Taskdt = RDB_GetDataTable("dbo.rtsp_MyTaskDocuments  '" & Replace(g_User, "'", "''") & "','" & Replace(v(0), "'", "''") & "','" & Replace(v(1), "'", "''") & "','" & Replace(v(2), "'", "''") & "','" & SD(Now) & "' ", "")
                 ' Only rows with a taskID are used, and only the first of them, because of the
                 ' Exit Sub inside the loop. The whole table still goes to TaskDocs_Dt.
                 Dim r() As DataRow = Taskdt.Select("taskID <>''")
