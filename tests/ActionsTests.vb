@@ -1,4 +1,4 @@
-''' <summary>Help, the Actions menu, password and year, and the lookup grid (M10, M11, M14, U1, U2).</summary>
+''' <summary>Help, the Actions menu, password and year, and the lookup grid.</summary>
 <TestFixture>
 Public Class ActionsTests
     Private m As MDIMain
@@ -19,7 +19,7 @@ Public Class ActionsTests
     End Function
 
     <Test>
-    Public Sub M10_HelpForTheCurrentTab()
+    Public Sub HelpForTheCurrentTab()
         m = OpenMain()
         Assert.IsNull(HelpShown(Sub() m.cmdHelp.PerformClick()), "the Dashboard has no help")
         Ui.Run(Sub() Item(m.mnuMasters, "Customers").PerformClick())
@@ -34,7 +34,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub U1_ChangePasswordAndSignInWithTheNewOne()
+    Public Sub ChangePasswordAndSignInWithTheNewOne()
         m = OpenMain()
         Ui.Run(Sub() m.mnuChangePwd.PerformClick())
         Dim f As RightUTL.frmChangePassword = Application.OpenForms.OfType(Of RightUTL.frmChangePassword).Single
@@ -67,7 +67,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub U2_ChangeFinancialYear()
+    Public Sub ChangeFinancialYear()
         m = OpenMain()
         Ui.Run(Sub() m.mnuChangeFinancial.PerformClick())
         Dim f As RightUTL.frmChangeFinanctialYear = Application.OpenForms.OfType(Of RightUTL.frmChangeFinanctialYear).Single
@@ -80,7 +80,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub M14_TheLookupGridOfAModuleForm()
+    Public Sub TheLookupGridOfAModuleForm()
         m = OpenMain()
         Dim frm As New Form With {.Name = "frmLookupUser"}
         Dim txt As New TextBox With {.Text = "C001", .MaxLength = 4}
@@ -120,7 +120,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub M11_CloseAllClosesEveryFormAndItsTab()
+    Public Sub CloseAllClosesEveryFormAndItsTab()
         m = OpenMain()
         Ui.Run(Sub() Item(m.mnuMasters, "Customers").PerformClick())
         Ui.Run(Sub() Item(m.mnuUtility, "Document Search").PerformClick())
@@ -132,7 +132,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub M11_PasswordAndYearOpenAsPopUps()
+    Public Sub PasswordAndYearOpenAsPopUps()
         m = OpenMain()
         Ui.Run(Sub() m.mnuChangeFinancial.PerformClick())
         Ui.Run(Sub() m.mnuChangePwd.PerformClick())
@@ -142,7 +142,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub M11_RegisterERPKeepsTheLicenceCheck()
+    Public Sub RegisterERPKeepsTheLicenceCheck()
         m = OpenMain()
         Dim shown As Boolean
         Dim msgs As List(Of String) = Ui.Run(Sub() m.RegisterToolStripMenuItem.PerformClick(),
@@ -163,7 +163,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub M11_ContactUsMailsTheProjectLeadAndManager()
+    Public Sub ContactUsMailsTheProjectLeadAndManager()
         m = OpenMain()
         Dim cases As New Dictionary(Of String, String()) From {
             {"mailto:lead@alder.example?subject=Alder%20Trading%20LLC&cc=manager@alder.example;info@vendor.example", {"lead@alder.example", "manager@alder.example"}},
@@ -183,7 +183,7 @@ Public Class ActionsTests
     End Sub
 
     <Test>
-    Public Sub M11_LogOutReturnsToTheLoginAndExitEnds()
+    Public Sub LogOutReturnsToTheLoginAndExitEnds()
         Dim login As New frmLogin
         Ui.Run(Sub() login.Show())
         login.Hide()

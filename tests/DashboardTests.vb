@@ -1,4 +1,4 @@
-''' <summary>The dashboards of the main window and their notification dialogs (M13, M1).</summary>
+''' <summary>The dashboards of the main window and their notification dialogs.</summary>
 <TestFixture>
 Public Class DashboardTests
     Private m As MDIMain
@@ -22,7 +22,7 @@ Public Class DashboardTests
     End Function
 
     <Test>
-    Public Sub M13_DashboardsTakeTheSavedChoicesAndChangeOnDemand()
+    Public Sub DashboardsTakeTheSavedChoicesAndChangeOnDemand()
         m = OpenMain(answer:=AddressOf Note)
         CollectionAssert.AreEquivalent({"Pending Approvals:4", "Unread Notifications:6"}, dialogs, "flagged dashboards with rows, one dialog each")
         CollectionAssert.AreEqual({"", "Documents on File", "Items Below Cost", "Open Tasks", "Pending Approvals", "Unread Notifications"}, m.GenDB1.cmbGDBList.Items)
@@ -47,7 +47,7 @@ Public Class DashboardTests
     End Sub
 
     <Test>
-    Public Sub M13_WithoutChoicesForTwoToFourDashboardOneFillsThePage()
+    Public Sub WithoutChoicesForTwoToFourDashboardOneFillsThePage()
         m = OpenMain("JOHN", answer:=AddressOf Note)
         CollectionAssert.AreEqual({"Pending Approvals:4"}, dialogs)
         CollectionAssert.AreEqual({"Open Tasks", "", "", ""}, Boards.Select(Function(g) g.cmbGDBList.Text))

@@ -1,4 +1,4 @@
-''' <summary>Inbox, alerts, documents and tasks (M6-M9) and their RightUTL forms (U3-U5).</summary>
+''' <summary>Inbox, alerts, documents and tasks and their RightUTL forms.</summary>
 <TestFixture>
 Public Class InboxTests
     Private m As MDIMain
@@ -19,7 +19,7 @@ Public Class InboxTests
     End Function
 
     <Test>
-    Public Sub M6_InboxCountsAndOpensItsItems()
+    Public Sub InboxCountsAndOpensItsItems()
         m = OpenMain()
         Assert.AreEqual("Inbox (3)", m.tsInBox.Text, "the timer's count of documents waiting")
         Assert.AreEqual("3 documents waiting for your approval.", m.NotifyIcon1.Text)
@@ -49,7 +49,7 @@ Public Class InboxTests
     End Sub
 
     <Test>
-    Public Sub M6_AnItemWithoutUserRightsIsRefused()
+    Public Sub AnItemWithoutUserRightsIsRefused()
         m = OpenMain("JOHN")
         Ui.Run(Sub() m.tsInBox.PerformClick())
         CollectionAssert.AreEqual({"You have no User Rights"}, Ui.Run(Sub() Item(m.tsInBox, "For Approval (1)", "Leave Request").PerformClick()))
@@ -59,7 +59,7 @@ Public Class InboxTests
     End Sub
 
     <Test>
-    Public Sub M7_U3_AlertsOpenTheirNotificationsToMarkRead()
+    Public Sub AlertsOpenTheirNotificationsToMarkRead()
         m = OpenMain()
         Ui.Run(Sub() m.cmdHome.PerformClick())
         Ui.Run(Sub() m.btnInBox.PerformClick())
@@ -87,7 +87,7 @@ Public Class InboxTests
     End Function
 
     <Test>
-    Public Sub M8_U4_DocumentsByClassAndType()
+    Public Sub DocumentsByClassAndType()
         m = OpenMain()
         Ui.Run(Sub() m.cmdHome.PerformClick())
         Ui.Run(Sub() m.btnDocuments.PerformClick())
@@ -110,7 +110,7 @@ Public Class InboxTests
     End Sub
 
     <Test>
-    Public Sub M9_U5_TasksOpenForUpdation()
+    Public Sub TasksOpenForUpdation()
         m = OpenMain()
         Ui.Run(Sub() m.tsTasks.PerformClick())
         CollectionAssert.AreEqual({"Open Tasks (1)", "Over Due (1)", "Today (1)", "Tomorrow (1)", "This Week (1)", "Later (1)"}, Captions(m.tsTasks.DropDownItems))

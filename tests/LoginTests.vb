@@ -1,4 +1,4 @@
-''' <summary>The login window (jobs L1-L6), opened as the program opens it, over the demo databases.</summary>
+''' <summary>The login window, opened as the program opens it, over the demo databases.</summary>
 <TestFixture>
 Public Class LoginTests
     Private f As frmLogin
@@ -35,7 +35,7 @@ Public Class LoginTests
     End Function
 
     <Test>
-    Public Sub L1_OpensWithTheCompaniesYearsAndTheLastLogin()
+    Public Sub OpensWithTheCompaniesYearsAndTheLastLogin()
         OpenLogin()
         CollectionAssert.AreEqual({"Alder Trading LLC", "Birch Foods Co"}, f.cmbCompany.Items)
         Assert.IsTrue(f.cmbCompany.Visible And f.lblCompany.Visible)
@@ -65,7 +65,7 @@ Public Class LoginTests
     End Sub
 
     <Test>
-    Public Sub L4_ChangingTheCompanyReconnectsAndReloads()
+    Public Sub ChangingTheCompanyReconnectsAndReloads()
         OpenLogin()
         Ui.Run(Sub() f.cmbCompany.SelectedItem = "Birch Foods Co")
         Assert.AreEqual("rtdemo_b", SqlConn.Database)
@@ -80,7 +80,7 @@ Public Class LoginTests
     End Sub
 
     <Test>
-    Public Sub L2_EachRefusalGivesItsMessage()
+    Public Sub EachRefusalGivesItsMessage()
         OpenLogin()
         CollectionAssert.AreEqual({"Please select an Authentication type"}, Ui.Run(Sub() f.cmdSignIn.PerformClick()))
         f.cmb_Auth.SelectedItem = "ObbeTor Authentication"
@@ -99,7 +99,7 @@ Public Class LoginTests
     End Sub
 
     <Test>
-    Public Sub L2_L5_RightCredentialsMeetTheLicenceCheck()
+    Public Sub RightCredentialsMeetTheLicenceCheck()
         OpenLogin()
         f.cmb_Auth.SelectedItem = "ObbeTor Authentication"
         f.txtUserId.Text = "admin"
@@ -130,7 +130,7 @@ Public Class LoginTests
     End Sub
 
     <Test>
-    Public Sub L3_WindowsAuthenticationSignsInTheSystemUser()
+    Public Sub WindowsAuthenticationSignsInTheSystemUser()
         OpenLogin()
         f.cmb_Auth.SelectedItem = "Windows Authentication"
         Assert.AreEqual(Environment.UserName, f.txtUserId.Text)
@@ -153,7 +153,7 @@ Public Class LoginTests
     End Sub
 
     <Test>
-    Public Sub L6_LinksEnterAndCancel()
+    Public Sub LinksEnterAndCancel()
         OpenLogin()
         Assert.IsTrue(Ui.Launches("mailto:info@vendor.example", Sub() Ui.Fire(f.lblemail, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lblemail.Links(0)))))
         Assert.IsTrue(Ui.Launches("http://www.vendor.example", Sub() Ui.Fire(f.lblweb, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lblweb.Links(0)))))

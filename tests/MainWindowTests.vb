@@ -1,4 +1,4 @@
-''' <summary>The main window (jobs M1-M5, M12, M15), behind the licence check.</summary>
+''' <summary>The main window, behind the licence check.</summary>
 <TestFixture>
 Public Class MainWindowTests
     Private m As MDIMain
@@ -9,7 +9,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M1_LoadShowsTheUsersWindow()
+    Public Sub LoadShowsTheUsersWindow()
         m = OpenMain()
         Assert.AreEqual("Alder Trading LLC", m.Text)
         CollectionAssert.IsSubsetOf({"Server : 127.0.0.1,14330", "|  Database : rtdemo_a", "|  Reg. Key : DEMO-0000-KEY", "|  Financial Year : 2026", "|  User : ADMIN", "|  Version : 1.0"}, Captions(m.StatusBar.Items))
@@ -33,7 +33,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M1_AnotherUserSeesHisMenusOnly()
+    Public Sub AnotherUserSeesHisMenusOnly()
         m = OpenMain("JOHN", "rtdemo_b")
         CollectionAssert.AreEqual({"Customers", "Inventory"}, Captions(m.mnuMasters.DropDownItems))
         CollectionAssert.AreEqual({"Sales Invoices"}, Captions(m.mnuTransactions.DropDownItems), "an empty branch is dropped")
@@ -45,7 +45,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M1_VersionAndExpiryWarnings()
+    Public Sub VersionAndExpiryWarnings()
         RDB_ExecuteNonQuery("update acparam set PARAM_VALUE='0.9' where PARAM_KEY in ('TormeVanVER','ObbeTorVER')")
         Try
             m = OpenMain()
@@ -67,7 +67,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M2_AMenuItemOpensItsFormInATabOnce()
+    Public Sub AMenuItemOpensItsFormInATabOnce()
         m = OpenMain()
         Ui.Run(Sub() Item(m.mnuUtility, "Document Search").PerformClick())
         CollectionAssert.AreEqual({"Document Search"}, Tabs(m))
@@ -87,7 +87,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M2_OpenTypesPopUpWindowAndFullScreen()
+    Public Sub OpenTypesPopUpWindowAndFullScreen()
         m = OpenMain()
         Ui.Run(Sub() Item(m.mnuUtility, "Change Password").PerformClick())
         Dim popUp As Form = Application.OpenForms.OfType(Of RightUTL.frmChangePassword).Single
@@ -105,7 +105,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M2_AGroupAsksForTheTypeOnlyWhenItHasSeveral()
+    Public Sub AGroupAsksForTheTypeOnlyWhenItHasSeveral()
         m = OpenMain()
         Dim listed As String() = Nothing
         Ui.Run(Sub() Item(m.mnuTransactions, "Purchasing", "Purchase Documents").PerformClick(),
@@ -126,7 +126,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M2_DirectMenu999ShowsTheMasterListing()
+    Public Sub DirectMenu999ShowsTheMasterListing()
         m = OpenMain()
         Ui.Run(Sub() Item(m.mnuMasters, "Customers").PerformClick())
         CollectionAssert.AreEqual({"Customers"}, Tabs(m))
@@ -138,7 +138,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M2_MoreThanTwentyTabsAreRefused()
+    Public Sub MoreThanTwentyTabsAreRefused()
         m = OpenMain()
         For i As Integer = 1 To 20
             Assert.IsTrue(m.AddTab(New Form, "DRAFT", "", "X" & i, "Form " & i))
@@ -149,7 +149,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M3_TheSidePanelBuildsEachTreeAndOpensALeaf()
+    Public Sub TheSidePanelBuildsEachTreeAndOpensALeaf()
         m = OpenMain()
         Ui.Run(Sub() Ui.Click(m.cmdHome))
         Assert.IsFalse(m.SplitContainer1.Panel1Collapsed)
@@ -175,7 +175,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M4_FavouritesFromTheTreeAndTheBar()
+    Public Sub FavouritesFromTheTreeAndTheBar()
         m = OpenMain()
         Ui.Run(Sub() m.cmdHome.PerformClick())
         Ui.Run(Sub() m.btnMasters.PerformClick())
@@ -200,7 +200,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M5_SearchOpensTheTypedOrTheLookedUpMenu()
+    Public Sub SearchOpensTheTypedOrTheLookedUpMenu()
         m = OpenMain()
         Ui.Run(Sub() Ui.Click(m.txtSearchMenu))
         Ui.Run(Sub() Ui.Type("Nothing Like It"))
@@ -220,7 +220,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M12_TheBIDropdownOpensItsForms()
+    Public Sub TheBIDropdownOpensItsForms()
         m = OpenMain()
         Ui.Run(Sub() Ui.Click(m.cmdBIDisplay))
         Ui.Run(Sub() Ui.Click(Item(m.cmdBIDisplay, "Sales Analysis")))
@@ -230,7 +230,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M15_ModuleFormsUseTheMainWindow()
+    Public Sub ModuleFormsUseTheMainWindow()
         m = OpenMain()
         Dim a As Form = New Form With {.Name = "frmA"}
         Assert.IsTrue(m.AddForm(a, "Form A"))
@@ -256,7 +256,7 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
-    Public Sub M2_AFormThatCannotBeFoundGivesAMessage()
+    Public Sub AFormThatCannotBeFoundGivesAMessage()
         Dim frm As Form = Nothing
         Dim msgs As List(Of String) = Ui.Run(Sub() frm = GetDLLForm("frmMissing", "RightUTL"))
         Assert.IsNull(frm)
